@@ -1,0 +1,37 @@
+Namespace Windows.Forms
+
+    Partial Public Class Form
+        Inherits System.Windows.Forms.Form
+
+        'Form overrides dispose to clean up the component list.
+        Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                If Not (Me.components Is Nothing) Then
+                    Me.components.Dispose()
+                End If
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
+        'Required by the Windows Form Designer
+        Private components As System.ComponentModel.IContainer
+
+        'NOTE: The following procedure is required by the Windows Form Designer
+        'It can be modified using the Windows Form Designer.  
+        'Do not modify it using the code editor.
+        <System.Diagnostics.DebuggerStepThrough()> _
+        Private Sub InitializeComponent()
+            Me.SuspendLayout()
+            '
+            'Form
+            '
+            Me.ClientSize = New System.Drawing.Size(506, 356)
+            Me.DoubleBuffered = True
+            Me.Name = "Form"
+            Me.Text = "Form"
+            Me.ResumeLayout(False)
+
+        End Sub
+
+    End Class
+End Namespace
