@@ -179,7 +179,7 @@ Friend Class BugDialogPopup
         TextBoxText = Regex.Replace(TextBoxText, "=", "+")
         TextBoxText = Regex.Replace(TextBoxText, ";", "")
         TextBoxText = Regex.Replace(TextBoxText, vbCrLf, ControlChars.VerticalTab)
-        HelperClasses.Helper.SendMail.SendMessage(Label6.Text, Label6.Text, appName, TextBoxText, True, "")
+        HelperClasses.Helper.SendMail.SendDebugMail(Label6.Text, Label6.Text, appName, TextBoxText, True, "")
         ' Removing the handler before adding it keeps exactly one subscription across repeated
         ' sends.
         RemoveHandler HelperClasses.Helper.SendMail.Callback, AddressOf SendMailCallback

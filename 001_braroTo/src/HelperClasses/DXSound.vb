@@ -29,23 +29,23 @@ Namespace HelperClasses
         Dim tempInt As Integer
         Dim SecBufVolume As Integer
         '-------------------------
-        Public Sub New(ByVal Control As Windows.Forms.Control)
+        Public Sub New(ByVal Control As System.Windows.Forms.Control)
             NewNow(Control, False, "")
         End Sub
         '---------------------------------------------------------------------
-        Public Sub New(ByVal Control As Windows.Forms.Control, ByVal Path As String)
+        Public Sub New(ByVal Control As System.Windows.Forms.Control, ByVal Path As String)
             NewNow(Control, False, Path)
         End Sub
         '---------------------------------------------------------------------
-        Public Sub New(ByVal Control As Windows.Forms.Control, ByVal GlobalFocus As Boolean)
+        Public Sub New(ByVal Control As System.Windows.Forms.Control, ByVal GlobalFocus As Boolean)
             NewNow(Control, GlobalFocus, "")
         End Sub
         '---------------------------------------------------------------------
-        Public Sub New(ByVal Control As Windows.Forms.Control, ByVal GlobalFocus As Boolean, ByVal Path As String)
+        Public Sub New(ByVal Control As System.Windows.Forms.Control, ByVal GlobalFocus As Boolean, ByVal Path As String)
             NewNow(Control, GlobalFocus, Path)
         End Sub
         '---------------------------------------------------------------------
-        Private Sub NewNow(ByVal Control As Windows.Forms.Control, ByVal GlobalFocus As Boolean, ByVal Path As String)
+        Private Sub NewNow(ByVal Control As System.Windows.Forms.Control, ByVal GlobalFocus As Boolean, ByVal Path As String)
 
             Device = New Device
             ' The Priority level is bound to the control's window. The device has to be created
