@@ -3,6 +3,8 @@ Namespace Windows.Forms
     Public Class ContextMenuStripEx
         Inherits ContextMenuStrip
 
+        Private Reopening As Boolean
+
         Sub New()
             MyBase.New()
         End Sub
@@ -17,6 +19,9 @@ Namespace Windows.Forms
         ''' </summary>
         Protected Overrides Sub OnOpening(ByVal e As System.ComponentModel.CancelEventArgs)
             MyBase.OnOpening(e)
+            ' The Show calls below raise Opening again (Mono has no guard against it).
+            If Reopening Then Return
+            Reopening = True
             Dim pos As Point = MousePosition
             ' A pointer on or below the bottom of the working area always opens the menu up and to
             ' the left.
@@ -38,6 +43,7 @@ Namespace Windows.Forms
                     Me.Show(pos, ToolStripDropDownDirection.Default)
                 End If
             End If
+            Reopening = False
         End Sub
 
     End Class
