@@ -40,7 +40,7 @@ Friend Class ToolTipPopupWindow
             pevent.Graphics.DrawString(refTT._Text, _
                                        refTT._Font, _
                                        New SolidBrush(refTT._ForeColor), _
-                                       New RectangleF(refTT._AddSize.Width / 2 + refTT._OffsetText.X, _
+                                       New RectangleF(CSng(refTT._AddSize.Width / 2 + refTT._OffsetText.X), _
                                                       refTT._OffsetText.Y, _
                                                       Width - refTT._OffsetText.X, _
                                                       Height - refTT._OffsetText.Y), _
