@@ -17,6 +17,19 @@ Public Class ComboBoxEx
     Private _ShowPlaceRectangle As Boolean
     Private _ShowPlaceRoundRectangleForImage As Boolean
 
+    Sub New()
+        MyBase.New()
+        Collection = New ComboBoxExCollection(Me)
+        SF = New StringFormat
+        SF.LineAlignment = StringAlignment.Center
+        DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        _PlaceRectangle = New Rectangle(5, 2, 25, 10)
+        _BorderColor = Color.Black
+        _CursorColor = Color.FromArgb(235, 235, 235)
+        _FocusableBorderColor = Color.White
+        _FocusableTextColor = Color.White
+    End Sub
+
     Private Sub ComboBoxEx_DrawItem(ByVal sender As Object, _
                 ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MyBase.DrawItem
         Dim Pen As Pen = New Pen(_BorderColor)
