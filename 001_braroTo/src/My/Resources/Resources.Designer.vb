@@ -1,0 +1,83 @@
+Option Strict On
+Option Explicit On
+
+Imports System
+
+Namespace My.Resources
+    
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module Resources
+        
+        Private resourceMan As Global.System.Resources.ResourceManager
+        
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+        
+        '''<summary>
+        '''  Returns the cached ResourceManager instance used by this class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("braroTo.Resources", GetType(Resources).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Overrides the current thread's CurrentUICulture property for all
+        '''  resource lookups using this strongly typed resource class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+
+        Friend ReadOnly Property Cancel() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Cancel", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Cut() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Cut", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Copy() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Copy", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Paste() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Paste", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Delete() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Delete", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SelectAll() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("SelectAll", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+    End Module
+End Namespace
