@@ -198,7 +198,7 @@ Namespace Windows.Forms
         Private Sub AllowCheckedType() 'Создание или разрушение CheckBox
             If _CheckedType = CheckedTypeEnum.CheckBox Then
                 If CheckBox Is Nothing Then
-                    CheckBox = New CheckBox
+                    CheckBox = New System.Windows.Forms.CheckBox
                     AddHandler CheckBox.CheckedChanged, AddressOf CheckType_CheckedChanged
                     Controls.Add(CheckBox)
                 End If
