@@ -24,6 +24,13 @@ Friend Class ToolTipPopupWindow
         BackColor = refTT._BackColor
         ' NoActivate shows the popup without taking focus from the window the user is working in.
         SetWindowPos(Handle, IntPtr.Zero, refTT._Position.X, refTT._Position.Y, refTT._Width, refTT._Height, ShowWindowPosition.NoActivate Or ShowWindowPosition.ShowWindow)
+        ' Under Mono that call places and shows nothing; the managed bounds and a fresh Visible
+        ' (the window is made without WS_VISIBLE) do it there.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Bounds = New Rectangle(refTT._Position.X, refTT._Position.Y, refTT._Width, refTT._Height)
+            Visible = False
+            Visible = True
+        End If
         ' The ToolTip keeps this Graphics and a reference to the popup, so it can draw on or reach
         ' the popup outside OnPaint.
         refTT._Graphics = CreateGraphics
@@ -55,6 +62,9 @@ Friend Class ToolTipPopupWindow
             Dim cp As CreateParams = MyBase.CreateParams
             cp.Caption = "sydarioToolTip(NativeWindow)"
             cp.Style = -1073741824
+            ' WS_POPUP with WS_CHILD is a popup on Windows, but Mono parks a WS_CHILD window without
+            ' a parent in a hidden one.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then cp.Style = cp.Style And Not &H40000000
             cp.ExStyle = &H88
             Return cp
         End Get
