@@ -189,7 +189,7 @@ Public Class RecoveryDialog
                 Catch ex As Exception
                     ' Not-found is recognised from the last Win32 error, not from the exception
                     ' type. It moves on at once instead of retrying.
-                    If Marshal.GetHRForLastWin32Error = &H80070424 Then 'The specified service does not exist
+                    If Marshal.GetLastWin32Error = &H424 Then 'The specified service does not exist
                         RD_ListView1.Items(Index).SubItems(1).Text = strNotFound
                         AllowNextIndex()
                     Else
