@@ -54,4 +54,37 @@ Public Class ToolTipTests
             Assert.Equal(1, Closed)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Hovered as ServiceUtility's text boxes are, the tooltip opens its popup window after the
+    ''' still delay, below the pointer, and a move of the pointer closes it again.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowsItsWindowBesideTheControlAfterTheDelay()
+        Using Owner As New Form()
+            Owner.Show()
+            Cursor.Position = New Point(300, 300)
+            Dim Tip As New TT(Owner)
+            Tip.ShowToolTip("A text longer than its box", Owner)
+            Dim Watch As Stopwatch = Stopwatch.StartNew()
+            Do Until Tip.IsShow OrElse Watch.Elapsed.TotalSeconds > 5
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.True(Tip.IsShow)
+            Assert.InRange(Watch.Elapsed.TotalMilliseconds, 500, 5000)
+            Dim Popup As Control = Tip.GetControl()
+            Assert.True(Popup.Visible)
+            Assert.Equal(New Rectangle(300, 320, Tip.Width, Tip.Height), Popup.Bounds)
+            Assert.Equal(Popup.Bounds, Tip.GetPopupWindowRectangle)
+
+            Cursor.Position = New Point(310, 300)
+            Watch.Restart()
+            Do While Tip.IsShow AndAlso Watch.Elapsed.TotalSeconds < 5
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.False(Tip.IsShow)
+        End Using
+    End Sub
 End Class
