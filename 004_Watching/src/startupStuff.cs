@@ -637,7 +637,7 @@ namespace Watching
             Label1.Text = FD.FileName;
             // The path is saved immediately as well as on close, so the choice survives even if
             // the program does not exit normally.
-            XMLres.SetValue("Path", "ToSoundFile", Label1.Text);
+            XMLres.MainNode.SetValue("Path", "ToSoundFile", Label1.Text);
             FD.Dispose();
             FD = null;
         }
@@ -663,7 +663,7 @@ namespace Watching
             // The baseline is kept when the path changes. If the new file's size differs from the
             // old file's size, the next scan alerts once.
             CreateRefToFile();
-            XMLres.SetValue("Path", "ToFile", Label3.Text);
+            XMLres.MainNode.SetValue("Path", "ToFile", Label3.Text);
             FD.Dispose();
             FD = null;
         }
@@ -735,10 +735,10 @@ namespace Watching
         /// </summary>
         private void Form1_Closing(object sender, System.ComponentModel.CancelEventArgs e)
         {
-            XMLres.SetValue("Path", "ToSoundFile", Label1.Text);
-            XMLres.SetValue("Path", "ToFile", Label3.Text);
-            XMLres.SetValue("Sound", "Volume", System.Convert.ToInt32(NumericUpDown1.Value));
-            XMLres.SetValue("Auto", "StartUp", CheckBox1.Checked);
+            XMLres.MainNode.SetValue("Path", "ToSoundFile", Label1.Text);
+            XMLres.MainNode.SetValue("Path", "ToFile", Label3.Text);
+            XMLres.MainNode.SetValue("Sound", "Volume", System.Convert.ToInt32(NumericUpDown1.Value));
+            XMLres.MainNode.SetValue("Auto", "StartUp", CheckBox1.Checked);
         }
 
         private void Form1_Load(object sender, System.EventArgs e)
@@ -748,17 +748,17 @@ namespace Watching
             // Otherwise the defaults below would be read instead of the saved settings.
             XMLres.Create("Config", "WatchingConfig", false);
             XMLres.Extension = "xml";
-            XMLres.Seargh();
+            XMLres.Search();
             XMLres.ActiveResourceName = "Config";
             // The baseline marker must be set before CreateRefToFile and Scan_Timer start, or the
             // first scan would compare against 0 and alert at once for any non-empty file.
             SaveFileLength = -1L;
             // Setting Checked here raises CheckBox1_CheckedChanged when the saved value is true,
             // which rewrites the Run entry with the current executable path.
-            CheckBox1.Checked = System.Convert.ToBoolean(XMLres.GetValue("Auto", "StartUp", false));
-            Label1.Text = System.Convert.ToString(XMLres.GetValue("Path", "ToSoundFile", System.Windows.Forms.Application.StartupPath + @"\1.wav"));
-            Label3.Text = System.Convert.ToString(XMLres.GetValue("Path", "ToFile", "Укажите файл"));
-            NumericUpDown1.Value = System.Convert.ToInt32(XMLres.GetValue("Sound", "Volume", 100));
+            CheckBox1.Checked = System.Convert.ToBoolean(XMLres.MainNode.GetValue("Auto", "StartUp", false));
+            Label1.Text = System.Convert.ToString(XMLres.MainNode.GetValue("Path", "ToSoundFile", System.Windows.Forms.Application.StartupPath + @"\1.wav"));
+            Label3.Text = System.Convert.ToString(XMLres.MainNode.GetValue("Path", "ToFile", "Укажите файл"));
+            NumericUpDown1.Value = System.Convert.ToInt32(XMLres.MainNode.GetValue("Sound", "Volume", 100));
             CreateRefToFile();
             // Scanning starts only after the paths and volume are loaded. Scan_Timer keeps the
             // Windows Forms default interval.
@@ -821,7 +821,7 @@ namespace Watching
                 reKey.DeleteValue("Watching", false);
             }
 
-            XMLres.SetValue("Auto", "StartUp", CheckBox1.Checked);
+            XMLres.MainNode.SetValue("Auto", "StartUp", CheckBox1.Checked);
         }
     }
 }
