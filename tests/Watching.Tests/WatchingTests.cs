@@ -111,6 +111,26 @@ namespace Watching.Tests
         }
 
         [Fact]
+        public void FlashAlternatesYellowAndLimeThenRestoresTheIcon()
+        {
+            var form = LoadedForm(TempDir());
+            var tray = (System.Windows.Forms.NotifyIcon)Member(form, "NotifyIcon1");
+            var colours = new System.Collections.Generic.List<int>();
+            for (int tick = 0; tick < 30; tick++)
+            {
+                Call(form, "Event_Timer_elapsed");
+                using (var frame = tray.Icon.ToBitmap())
+                    colours.Add(frame.GetPixel(8, 8).ToArgb());
+            }
+            Assert.Equal(System.Drawing.Color.Yellow.ToArgb(), colours[0]);
+            Assert.Equal(System.Drawing.Color.Lime.ToArgb(), colours[1]);
+            Assert.Equal(colours[0], colours[28]);
+            Call(form, "Event_Timer_elapsed");
+            Assert.Same(form.Icon, tray.Icon);
+            form.Dispose();
+        }
+
+        [Fact]
         public void SettingsComeBackAfterARestart()
         {
             string dir = TempDir();
