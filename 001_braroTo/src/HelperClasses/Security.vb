@@ -309,7 +309,9 @@ Public Class Security
             _FS = New FileStream(_SourceFilePath, FileMode.Open)
             _CS = New CryptoStream(_FS, _CT, CryptoStreamMode.Read)
             ReDim _DecryptedBytes(CInt(_FS.Length - 1))
-            _CS.Read(_DecryptedBytes, 0, _DecryptedBytes.Length - 1)
+            ' The cipher text is longer than the plain text by its padding: only the bytes read
+            ' are handed back.
+            ReDim Preserve _DecryptedBytes(_CS.Read(_DecryptedBytes, 0, _DecryptedBytes.Length - 1) - 1)
             _FS.Flush()
             _CS.Close()
 

@@ -43,8 +43,10 @@ Namespace Windows.Forms
         Private Sub FoldersView_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
             Dim hiddenVal As Integer
             Dim superHiddenVal As Integer
+            ' Opened through CreateSubKey: a fresh profile (Mono's registry) lacks the key, and an
+            ' empty one gives the defaults below.
             Dim key As RegistryKey = _
-                Registry.CurrentUser.OpenSubKey( _
+                Registry.CurrentUser.CreateSubKey( _
                     "Software\Microsoft\Windows\" & _
                     "CurrentVersion\Explorer\Advanced")
             hiddenVal = _

@@ -31,6 +31,137 @@ Namespace Windows.Forms
     Public Event MouseUp As System.Windows.Forms.MouseEventHandler
     Public Event BackgroundTextureChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 #End Region
+#Region "Constructor and paint"
+    Public Sub New()
+      MyBase.New()
+      InitializeComponent()
+      _SF = New System.Drawing.StringFormat
+      _SF.Alignment = StringAlignment.Center
+      _SF.LineAlignment = StringAlignment.Center
+      _OwnerDrawText = New ImageButtonOwnerDrawTextEvent
+      _NormalTextColor = Color.Black
+      _PushTextColor = Color.Black
+      _NormalBackColor = SystemColors.Control
+      _PushBackColor = SystemColors.Control
+      _MouseEnterBackcolor = Color.Transparent
+      _MouseEnterTextColor = Color.Transparent
+      _ShowBackgroundImage = True
+      _ShowImage = True
+      _ImageRectangle = New Rectangle(0, 0, 16, 16)
+      _SetGammaInBackgroundImage = 1.0F
+      _CutColorInBackgroundImage = Color.Black
+      _OldColorInBackgroundImage = Color.Transparent
+      _NewColorInBackgroundImage = Color.Transparent
+      AddHandler MyBase.Resize, AddressOf ImageButton_Resize
+      AddHandler MyBase.Load, AddressOf ImageButton_Load
+      AddHandler MyBase.MouseEnter, AddressOf ImageButton_MouseEnter
+      AddHandler MyBase.MouseLeave, AddressOf ImageButton_MouseLeave
+      AddHandler MyBase.BackgroundImageChanged, AddressOf ImageButton_BackgroundImageChanged
+    End Sub
+
+    ''' <summary>
+    ''' Draws the state colour, the background image, the image and the text, then lets the base
+    ''' raise Paint, so Paint handlers and the border draw on top.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+      Dim Pushed As Boolean = Me.ButtonEvent = StateEventEnum.Push OrElse Me._ByForcePushButton
+      Dim StateBackColor As Color = Me._NormalBackColor
+      Dim StateImage As Image = Me._NormalImage
+      Dim StateTextColor As Color = Me._NormalTextColor
+      If Pushed Then
+        StateBackColor = Me._PushBackColor
+        StateTextColor = Me._PushTextColor
+        If Me._PushImage IsNot Nothing Then StateImage = Me._PushImage
+      ElseIf Me.IsMouseEnter Then
+        ' Transparent hover colours and a missing hover image keep the normal look.
+        If Me._MouseEnterBackcolor <> Color.Transparent Then StateBackColor = Me._MouseEnterBackcolor
+        If Me._MouseEnterTextColor <> Color.Transparent Then StateTextColor = Me._MouseEnterTextColor
+        If Me._MouseEnterBackgroundImage IsNot Nothing Then StateImage = Me._MouseEnterBackgroundImage
+      End If
+      Dim g As Graphics = e.Graphics
+      Using b As New SolidBrush(StateBackColor)
+        g.FillRectangle(b, Me.ClientRectangle)
+      End Using
+
+      If Me._ShowBackgroundImage AndAlso StateImage IsNot Nothing Then
+        Dim Img As New Bitmap(StateImage)
+        Select Case Me._BackgroundImageRotate
+          Case RotateEnum.GoOnTo_90 : Img.RotateFlip(RotateFlipType.Rotate90FlipNone)
+          Case RotateEnum.GoOnTo_180 : Img.RotateFlip(RotateFlipType.Rotate180FlipNone)
+          Case RotateEnum.GoOnTo_270 : Img.RotateFlip(RotateFlipType.Rotate270FlipNone)
+        End Select
+        ' OffsetBackgroundImageRectangle moves the image and widens or narrows it.
+        Dim r As New Rectangle(Me._OffsetBackgroundImageRectangle.X, Me._OffsetBackgroundImageRectangle.Y, _
+                               Me.Width + Me._OffsetBackgroundImageRectangle.Width, Me.Height + Me._OffsetBackgroundImageRectangle.Height)
+        If Pushed Then r.Offset(Me._OffsetBackgroundImageOnPush)
+        Dim ia As New Imaging.ImageAttributes
+        ia.SetGamma(Me._SetGammaInBackgroundImage)
+        If Me._AllowReplaceColorInBackgroundImage Then
+          Dim cm As New Imaging.ColorMap
+          cm.OldColor = Me._OldColorInBackgroundImage
+          cm.NewColor = Me._NewColorInBackgroundImage
+          ia.SetRemapTable(New Imaging.ColorMap() {cm})
+        End If
+        If Me._AllowCutColorInBackgroundImage Then ia.SetColorKey(Me._CutColorInBackgroundImage, Me._CutColorInBackgroundImage)
+        RaiseEvent BackgroundImageAttributes(Me, ia)
+        g.DrawImage(Img, r, 0, 0, Img.Width, Img.Height, GraphicsUnit.Pixel, ia)
+        Img.Dispose()
+      End If
+
+      ' Text and image turn together about the centre of the button.
+      Dim Angle As Integer
+      Select Case Me._TextAndImageRotate
+        Case CustomRotateEnum.GoOnTo_90 : Angle = 90
+        Case CustomRotateEnum.GoOnTo_180 : Angle = 180
+        Case CustomRotateEnum.GoOnTo_270 : Angle = 270
+        Case CustomRotateEnum.GoOnTo_Castom : Angle = Me._TextAndImageCustomRotate
+      End Select
+      Dim SavedState As Drawing2D.GraphicsState = g.Save()
+      If Angle <> 0 Then
+        g.TranslateTransform(CSng(Me.Width / 2), CSng(Me.Height / 2))
+        g.RotateTransform(Angle)
+        g.TranslateTransform(-CSng(Me.Width / 2), -CSng(Me.Height / 2))
+      End If
+
+      If Me._ShowImage AndAlso Me._Image IsNot Nothing Then
+        Dim ir As Rectangle = Me._ImageRectangle
+        If Pushed Then ir.Offset(Me._OffsetImageOnPush)
+        g.DrawImage(Me._Image, ir)
+      End If
+
+      Dim TextFont As Font = Me.Font
+      Dim TextBrush As Brush = New SolidBrush(StateTextColor)
+      Dim TextOffset As Point = Me._OffsetText
+      Dim TextOffsetOnPush As Point = Me._OffsetTextOnPush
+      Dim TextGraphics As Graphics = g
+      If Me._DrawText = DrawStyleEnum.OwnerDraw Then
+        With Me._OwnerDrawText
+          .Graphics = g
+          .Font = TextFont
+          .TextBrush = TextBrush
+          .OffsetText = TextOffset
+          .OffsetTextOnPush = TextOffsetOnPush
+          ._ButtonEvent = Me.ButtonEvent
+        End With
+        RaiseEvent OwnerDrawText(Me, Me._OwnerDrawText)
+        With Me._OwnerDrawText
+          TextGraphics = .Graphics
+          TextFont = .Font
+          TextBrush = .TextBrush
+          TextOffset = .OffsetText
+          TextOffsetOnPush = .OffsetTextOnPush
+        End With
+      End If
+      ' A handler that clears the brush keeps the text from being drawn.
+      If TextBrush IsNot Nothing AndAlso TextFont IsNot Nothing AndAlso TextGraphics IsNot Nothing AndAlso Me.Text <> "" Then
+        If Pushed Then TextOffset.Offset(TextOffsetOnPush)
+        TextGraphics.DrawString(Me.Text, TextFont, TextBrush, New RectangleF(TextOffset.X, TextOffset.Y, Me.Width, Me.Height), Me._SF)
+      End If
+      g.Restore(SavedState)
+
+      MyBase.OnPaint(e)
+    End Sub
+#End Region
 #Region "Add Property"
 
 

@@ -15,6 +15,24 @@ Namespace Windows.Forms
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+      MyBase.New()
+      Me.Collection = New ListViewExCollection(Me)
+      Me._CursorColor = Color.FromArgb(235, 235, 235)
+      Me._FocusableTextColor = Color.White
+      Me._PlaceRectangle = New Rectangle(1, 2, 16, 12)
+      ' Rows are drawn from their ListViewExItem in DrawSubItem, which the list raises in Details
+      ' view with OwnerDraw on.
+      Me.View = System.Windows.Forms.View.Details
+      Me.OwnerDraw = True
+      AddHandler Me.DrawSubItem, AddressOf ListViewEx_DrawSubItem
+      AddHandler Me.DrawColumnHeader, AddressOf ListViewEx_DrawColumnHeader
+    End Sub
+
+    Private Sub ListViewEx_DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs)
+      e.DrawDefault = True
+    End Sub
+
 #End Region
 
 

@@ -31,6 +31,8 @@ Public Class NumericUpDown : Inherits BaseControl
         _TopUp = -1
         _TopDown = -4
         _ButtonsBackColor = SystemColors.Control
+        ' The designer leaves out a Max equal to its DefaultValue, so the field starts there.
+        _Max = 10
     End Sub
 #End Region
 #Region "NumericUpDown 改变控件高度和宽度"

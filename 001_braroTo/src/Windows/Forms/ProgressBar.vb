@@ -56,7 +56,8 @@ Partial Public Class ProgressBar
         _ProgressDigitAlignment = ContentAlignment.MiddleCenter
         _ProgressDigitColor = Color.White
         _RefreshTextInterval = 1
-        _Max = 100
+        ' Through the property, so the pixel and percent scales exist before the first Value.
+        Maximum = 100
         _RefreshInterval = 10
         _ShowProgressDigit = True
         _CustomDrawStyle = DrawStyleEnum.Normal

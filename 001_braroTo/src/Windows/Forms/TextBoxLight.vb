@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Text
 
 Namespace Windows.Forms
-Partial Class TextBoxLight
+Partial Public Class TextBoxLight
     Inherits System.Windows.Forms.UserControl
 
 #Region "Declarations"
@@ -115,7 +115,9 @@ Partial Class TextBoxLight
         Me.SetStyle(ControlStyles.UserPaint, True)
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, True)
         Me.SetStyle(ControlStyles.DoubleBuffer, True)
-        CursorTimer = New System.Windows.Forms.Timer
+        ' Held in components, so disposing the control stops the blinking with it.
+        components = New System.ComponentModel.Container
+        CursorTimer = New System.Windows.Forms.Timer(components)
         ' Each tick flips the caret on or off, so one full blink takes 360 ms.
         CursorTimer.Interval = 180
         AddHandler CursorTimer.Tick, AddressOf CursorTimer_Tick

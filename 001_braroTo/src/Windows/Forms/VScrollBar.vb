@@ -766,6 +766,110 @@ Public Property DrawStyle() As DrawStyleEnum
     End Property
 
     '----------------------
+    Private Sub VScrollBar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' A press on the track pages toward the pointer until the thumb covers it; ValueVector is
+        ' the direction only (see LargeValueTimer_Elapsed).
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        If e.Y < ImageButton3.Top Then
+            ValueVector = -1
+        ElseIf e.Y >= ImageButton3.Top + ImageButton3.Height Then
+            ValueVector = 1
+        Else
+            Exit Sub
+        End If
+        ' The value that centres the thumb on the pointer, by the same mapping as the thumb drag.
+        If _Minimum < 0 Then
+            tempInt2 = _Minimum
+        Else
+            tempInt2 = 0
+        End If
+        tempInt = Me.Height - ImageButton1.Height * 2 - 2 - ImageButton3.Height
+        If tempInt <= 0 Then
+            LargeChangeLocate = tempInt2
+        Else
+            LargeChangeLocate = CInt(((_Maximum - _Minimum - _LargeChange) * (e.Y - ImageButton3.Height \ 2 - ImageButton1.Height - 1)) / tempInt + tempInt2)
+        End If
+        If LargeChangeLocate > _Maximum - _LargeChange Then LargeChangeLocate = _Maximum - _LargeChange
+        If LargeChangeLocate < _Minimum Then LargeChangeLocate = _Minimum
+        DelayLoop = 0
+        LargeValueTimer.Start()
+        RaiseOwnerDrawBackground(OwnerDrawEventEnum.MouseDown)
+        Me.Invalidate()
+    End Sub
+
+    '----------------------
+    Private Sub VScrollBar_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Not LargeValueTimer.Enabled Then Exit Sub
+        ' Released before the repeat started: one page, as the arrow buttons take one step.
+        If DelayLoop < 8 Then
+            DelayLoop = 8
+            LargeValueTimer_Elapsed(Me, EventArgs.Empty)
+        End If
+        LargeValueTimer.Stop()
+        DelayLoop = 0
+        RaiseEvent Scroll(Me, New ScrollEventArgs(ScrollEventType.EndScroll, Me._Value))
+        RaiseOwnerDrawBackground(OwnerDrawEventEnum.MouseUp)
+        Me.Invalidate()
+    End Sub
+
+    '----------------------
+    Private Sub VScrollBar_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+        tempBaseDraw = True
+        tempG = e.Graphics
+        If _DrawStyle = DrawStyleEnum.OwnerDraw Then
+            With _OD
+                ._BaseDraw = tempBaseDraw
+                ._ButtonEvent = OwnerDrawButtonEventEnum.Background
+                ._Event = OwnerDrawEventEnum.Paint
+                ._Graphics = e.Graphics
+                ._Rectangle = Me.ClientRectangle
+            End With
+            RaiseEvent OwnerDraw(Me, _OD)
+            tempBaseDraw = _OD._BaseDraw
+            tempG = _OD._Graphics
+        End If
+        ' While the track is held, the stretch between the thumb and the pointer shows in
+        ' BackColorUnderLargeChange.
+        If tempBaseDraw AndAlso LargeValueTimer.Enabled Then
+            tempInt = PointToClient(MousePosition).Y
+            If ValueVector = 1 Then
+                tempInt2 = ImageButton3.Top + ImageButton3.Height
+                If tempInt > ImageButton2.Top Then tempInt = ImageButton2.Top
+            Else
+                tempInt2 = tempInt
+                If tempInt2 < ImageButton1.Height Then tempInt2 = ImageButton1.Height
+                tempInt = ImageButton3.Top
+            End If
+            If tempInt > tempInt2 Then tempG.FillRectangle(LargeChangeBrush, 0, tempInt2, Me.Width, tempInt - tempInt2)
+        End If
+    End Sub
+
+    '----------------------
+    Private Sub VScrollBar_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseOwnerDrawBackground(OwnerDrawEventEnum.MouseEnter)
+    End Sub
+
+    '----------------------
+    Private Sub VScrollBar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseOwnerDrawBackground(OwnerDrawEventEnum.MouseLeave)
+    End Sub
+
+    '----------------------
+    Private Sub RaiseOwnerDrawBackground(ByVal DrawEvent As OwnerDrawEventEnum)
+        If _DrawStyle = DrawStyleEnum.OwnerDraw Then
+            With _OD
+                ._BaseDraw = True
+                ._ButtonEvent = OwnerDrawButtonEventEnum.Background
+                ._Event = DrawEvent
+                ._Graphics = Me.CreateGraphics
+                ._Rectangle = Me.ClientRectangle
+            End With
+            RaiseEvent OwnerDraw(Me, _OD)
+            tempBaseDraw = _OD._BaseDraw
+        End If
+    End Sub
+
+    '----------------------
     Private Sub ImageButton1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageButton1.MouseEnter
         If _DrawStyle = DrawStyleEnum.OwnerDraw Then
             With _OD
