@@ -43,8 +43,9 @@ Public Class PrivateFonts
         If Not System.IO.Path.IsPathRooted(Path) OrElse
             Not Directory.Exists(Path) Then Exit Sub
 
-        ' Windows file patterns are case-insensitive, so files ending in ".ttf" are also found.
-        Dim AllFonts As String() = Directory.GetFiles(Path, "*.TTF")
+        ' Windows file patterns are case-insensitive, so files ending in ".TTF" are also found
+        ' there; Mono matches the case as written, and font files there end in ".ttf".
+        Dim AllFonts As String() = Directory.GetFiles(Path, "*.ttf")
 
         Array.Clear(Me.colPF.Families, 0, Me.colPF.Families.Length)
 
