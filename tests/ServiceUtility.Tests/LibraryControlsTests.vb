@@ -6,22 +6,22 @@ Imports braroTo.Windows.Forms
 ''' <summary>
 ''' Paints a control through its own paint code into a bitmap.
 ''' </summary>
-Friend Module Snapshot
-    Friend Function Paint(ByVal C As Control) As Bitmap
+Friend Module ControlSnapshot
+    Friend Function PaintedBitmap(ByVal C As Control) As Bitmap
         Dim Bmp As New Bitmap(C.Width, C.Height)
         C.DrawToBitmap(Bmp, New Rectangle(0, 0, C.Width, C.Height))
         Return Bmp
     End Function
 
-    Friend Function CountPixels(ByVal Bmp As Bitmap, ByVal Colour As Color) As Integer
+    Friend Function PixelsOfColour(ByVal Bmp As Bitmap, ByVal Colour As Color) As Integer
         For x As Integer = 0 To Bmp.Width - 1
             For y As Integer = 0 To Bmp.Height - 1
-                If Bmp.GetPixel(x, y).ToArgb = Colour.ToArgb Then CountPixels += 1
+                If Bmp.GetPixel(x, y).ToArgb = Colour.ToArgb Then PixelsOfColour += 1
             Next
         Next
     End Function
 
-    Friend Function Mouse(ByVal X As Integer, ByVal Y As Integer) As MouseEventArgs
+    Friend Function LeftButtonAt(ByVal X As Integer, ByVal Y As Integer) As MouseEventArgs
         Return New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0)
     End Function
 End Module
@@ -30,29 +30,29 @@ Public Class ImageButtonTests
     Private Class Pressable
         Inherits ImageButton
         Public Sub Press()
-            OnMouseDown(Mouse(5, 5))
+            OnMouseDown(LeftButtonAt(5, 5))
         End Sub
         Public Sub Release()
-            OnMouseUp(Mouse(5, 5))
+            OnMouseUp(LeftButtonAt(5, 5))
         End Sub
     End Class
 
     <Fact>
     Public Sub PaintsTheColourOfItsStateAndLetsTheHostDropTheText()
         Dim B As New Pressable With {.Width = 60, .Height = 30, .NormalBackColor = Color.Red, .PushBackColor = Color.Blue}
-        Assert.Equal(Color.Red.ToArgb, Paint(B).GetPixel(3, 3).ToArgb)
+        Assert.Equal(Color.Red.ToArgb, PaintedBitmap(B).GetPixel(3, 3).ToArgb)
         B.Press()
-        Assert.Equal(Color.Blue.ToArgb, Paint(B).GetPixel(3, 3).ToArgb)
+        Assert.Equal(Color.Blue.ToArgb, PaintedBitmap(B).GetPixel(3, 3).ToArgb)
         B.Release()
-        Assert.Equal(Color.Red.ToArgb, Paint(B).GetPixel(3, 3).ToArgb)
+        Assert.Equal(Color.Red.ToArgb, PaintedBitmap(B).GetPixel(3, 3).ToArgb)
 
         B.Font = New Font(FontFamily.GenericSansSerif, 14, FontStyle.Bold)
         B.NormalTextColor = Color.Green
         B.Text = "WW"
-        Assert.True(CountPixels(Paint(B), Color.Green) > 0)
+        Assert.True(PixelsOfColour(PaintedBitmap(B), Color.Green) > 0)
         B.DrawText = ImageButton.DrawStyleEnum.OwnerDraw
         AddHandler B.OwnerDrawText, Sub(s, e) e.TextBrush = Nothing
-        Assert.Equal(0, CountPixels(Paint(B), Color.Green))
+        Assert.Equal(0, PixelsOfColour(PaintedBitmap(B), Color.Green))
     End Sub
 End Class
 
@@ -60,8 +60,8 @@ Public Class VScrollBarTests
     Private Class Track
         Inherits braroTo.Windows.Forms.VScrollBar
         Public Sub Click(ByVal Y As Integer)
-            OnMouseDown(Mouse(5, Y))
-            OnMouseUp(Mouse(5, Y))
+            OnMouseDown(LeftButtonAt(5, Y))
+            OnMouseUp(LeftButtonAt(5, Y))
         End Sub
     End Class
 
@@ -91,10 +91,10 @@ Public Class ButtonTests
     Private Class Clickable
         Inherits braroTo.Windows.Forms.Button
         Public Sub Press()
-            OnMouseDown(Mouse(5, 5))
+            OnMouseDown(LeftButtonAt(5, 5))
         End Sub
         Public Sub Release()
-            OnMouseUp(Mouse(5, 5))
+            OnMouseUp(LeftButtonAt(5, 5))
         End Sub
     End Class
 
@@ -163,7 +163,7 @@ Public Class ProgressBarTests
         For i As Integer = 1 To 11
             P.Value = 50
         Next
-        Dim Bmp As Bitmap = Paint(P)
+        Dim Bmp As Bitmap = PaintedBitmap(P)
         Assert.Equal(Color.Blue.ToArgb, Bmp.GetPixel(20, 10).ToArgb)
         Assert.NotEqual(Color.Blue.ToArgb, Bmp.GetPixel(180, 10).ToArgb)
     End Sub
@@ -181,13 +181,13 @@ Public Class InformationFieldTests
     Public Sub TitleBandAndValueAreaSplitTheField()
         Dim F As New InformationField With {.TitleText = "Title", .Text = "WWW", .ForeColor = Color.Green}
         F.Font = New Font(FontFamily.GenericSansSerif, 14, FontStyle.Bold)
-        Dim Bmp As Bitmap = Paint(F)
+        Dim Bmp As Bitmap = PaintedBitmap(F)
         Assert.Equal(Color.PeachPuff.ToArgb, Bmp.GetPixel(3, 3).ToArgb)
-        Assert.True(CountPixels(Bmp, Color.Green) > 0)
+        Assert.True(PixelsOfColour(Bmp, Color.Green) > 0)
 
         AddHandler F.OwnerDrawLabel, AddressOf OwnerDraw
         F.DrawStyle = InformationField.DrawStyleEnum.OwnerDraw
-        Assert.Equal(0, CountPixels(Paint(F), Color.Green))
+        Assert.Equal(0, PixelsOfColour(PaintedBitmap(F), Color.Green))
         Assert.Equal(New RectangleF(1, 21, 137, 35), Seen)
         Assert.Equal(Seen, F.GetLabelRectangle)
     End Sub
