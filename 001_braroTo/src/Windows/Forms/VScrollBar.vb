@@ -799,9 +799,9 @@ Public Property DrawStyle() As DrawStyleEnum
 
     '----------------------
     Private Sub VScrollBar_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If Not LargeValueTimer.Enabled Then Exit Sub
+        If e.Button <> MouseButtons.Left Then Exit Sub
         ' Released before the repeat started: one page, as the arrow buttons take one step.
-        If DelayLoop < 8 Then
+        If LargeValueTimer.Enabled AndAlso DelayLoop < 8 Then
             DelayLoop = 8
             LargeValueTimer_Elapsed(Me, EventArgs.Empty)
         End If
