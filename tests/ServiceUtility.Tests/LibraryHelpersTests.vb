@@ -2,6 +2,7 @@ Imports System.Collections.Generic
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports braroTo.HelperClasses
+Imports Microsoft.Win32
 
 Public Class SecurityTests
     Private Shared Function NewFile() As String
@@ -131,3 +132,21 @@ Public Class PrivateFontsTests
     End Sub
 End Class
 
+Public Class HelperTests
+    Public Sub New()
+        ScratchRegistry.Use()
+    End Sub
+
+    <Fact>
+    Public Sub RegisterExtensionWritesTheClassAndItsOpenCommand()
+        Dim Ext As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Assert.True(Helper.RegisterExtension(Ext, "Test." & Ext, "/opt/app/Win32Icons.dll", 1, "/opt/app/ServiceUtility.exe", "-ip", "Image point"))
+        Assert.True(Directory.Exists(Path.Combine(ScratchRegistry.Use(), "ClassesRoot", "." & Ext)))
+
+        Assert.Equal("Test." & Ext, Registry.ClassesRoot.OpenSubKey("." & Ext).GetValue(""))
+        Dim ClassKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("Test." & Ext)
+        Assert.Equal("Image point", ClassKey.GetValue("FriendlyTypeName"))
+        Assert.Equal("/opt/app/Win32Icons.dll,1", ClassKey.OpenSubKey("DefaultIcon").GetValue(""))
+        Assert.Equal("""/opt/app/ServiceUtility.exe"" -ip ""%1""", ClassKey.OpenSubKey("shell\open\command").GetValue(""))
+    End Sub
+End Class
