@@ -9,7 +9,7 @@ Public Class TrafficSizePicker
     Inherits UserControl
 
     Private CB As ComboBox
-    Private NUM As NumericUpDown
+    Private NUM As System.Windows.Forms.NumericUpDown
     Private _MaxValue As Long
     Private _MinValue As Long
     Private _Value As Long
@@ -56,7 +56,7 @@ Public Class TrafficSizePicker
         CB.SelectedIndex = 0
         AddHandler CB.SelectedIndexChanged, AddressOf CB_SelectedIndexEvent
 
-        NUM = New NumericUpDown
+        NUM = New System.Windows.Forms.NumericUpDown
         With NUM
             .Left = 0
             .Top = 0

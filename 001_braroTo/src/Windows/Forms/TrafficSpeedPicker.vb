@@ -9,7 +9,7 @@ Public Class TrafficSpeedPicker
     Inherits UserControl
 
     Private CB As ComboBox
-    Private NUM As NumericUpDown
+    Private NUM As System.Windows.Forms.NumericUpDown
     Private _MaxValue As Long
     Private _MinValue As Long
     Private _Value As Long
@@ -61,7 +61,7 @@ Public Class TrafficSpeedPicker
         CB.SelectedIndex = 4
         AddHandler CB.SelectedIndexChanged, AddressOf CB_SelectedIndexEvent
 
-        NUM = New NumericUpDown
+        NUM = New System.Windows.Forms.NumericUpDown
         With NUM
             .Left = 0
             .Top = 0
