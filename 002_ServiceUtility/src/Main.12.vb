@@ -307,6 +307,7 @@ Partial Public Class Main
 			.TextBox1.Text = DefaultDescription
 			Select Case .ShowDialog()
 				Case Windows.Forms.DialogResult.OK
+					DefaultDescription = .TextBox1.Text
 					Return DescriptionSystemRestoreDialogEnum.Ok
 				Case Windows.Forms.DialogResult.Cancel
 					Return DescriptionSystemRestoreDialogEnum.Cancel

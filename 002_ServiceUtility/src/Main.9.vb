@@ -36,7 +36,7 @@ Partial Public Class Main
 
     ''' <summary>Проверяет, является ли данная служба системной?</summary>
     ''' <param name="ServiceName">Short-имя службы</param>
-    Friend Function IsSystemService(ByVal ServiceName As String) As Boolean
+    Friend Shared Function IsSystemService(ByVal ServiceName As String) As Boolean
         ' The name must match one of these short names exactly. Any other name, including a
         ' display name, returns False.
         Select Case ServiceName

@@ -51,9 +51,9 @@ Partial Public Class Main
     ''' <summary> The main entry point for the application. </summary>
     <STAThread()> _
     Friend Shared Sub a()
-        ' Only NT-family systems are allowed. End stops the process at once, so no form or
-        ' settings file is touched.
-        If System.Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+        ' Only NT-family systems are allowed, and Unix, where the stand-ins of stubs/ take
+        ' Windows' place. End stops the process at once, so no form or settings file is touched.
+        If System.Environment.OSVersion.Platform <> PlatformID.Win32NT AndAlso System.Environment.OSVersion.Platform <> PlatformID.Unix Then
             MsgBox("The program can be started only under following operational systems WinNT, Win2000, WinXP, Win2003 or later", MsgBoxStyle.Critical)
             End
         End If
