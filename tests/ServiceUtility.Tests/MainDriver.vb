@@ -1,0 +1,153 @@
+Imports System.Diagnostics
+Imports System.Linq
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' Starts ServiceUtility the way a user does (Main.a) in a process of its own, from a scratch copy
+''' of the program's folder (Application.StartupPath is the folder of the process's executable),
+''' and plays the user: the first-start licence dialog is answered with OK, the demo notice with
+''' "try the demo", the close confirmation with Yes. Once the window has loaded, the steps given on
+''' the command line run on it and what they show is written to a file; then the window is closed.
+''' </summary>
+''' <remarks>
+''' Usage: ServiceUtility.Tests.exe &lt;output file&gt; step... ; steps: "list", "click &lt;item name&gt;",
+''' "select &lt;service name&gt;", "find &lt;text&gt;".
+''' </remarks>
+Friend Module MainDriver
+    Private Output As StreamWriter
+    Private Steps As String()
+    Private Window As ServiceUtility.Main
+    Private Busy As Boolean
+    Private Closing As Boolean
+
+    <STAThread()>
+    Sub Main(ByVal Args As String())
+        Output = New StreamWriter(Args(0)) With {.AutoFlush = True}
+        Steps = Args.Skip(1).ToArray()
+        Dim Player As New Timer With {.Interval = 200}
+        AddHandler Player.Tick, AddressOf Play
+        Player.Start()
+        Try
+            GetType(ServiceUtility.Main).GetMethod("a", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            Output.WriteLine("closed")
+        Catch ex As Exception
+            Output.WriteLine("error" & vbTab & ex.ToString().Replace(vbLf, " "))
+        End Try
+        Output.Close()
+    End Sub
+
+    Private Sub Play(ByVal sender As Object, ByVal e As EventArgs)
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If TypeOf F Is ServiceUtility.LicenseDialog Then
+                CType(F, ServiceUtility.LicenseDialog).Button1.PerformClick()
+            ElseIf TypeOf F Is ServiceUtility.LicensePopupDialog Then
+                F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
+            ElseIf TypeOf F Is ServiceUtility.Main Then
+                Window = CType(F, ServiceUtility.Main)
+            ElseIf F.Modal Then
+                ' Any other question (the close confirmation) is answered Yes and noted.
+                Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text)
+                F.DialogResult = DialogResult.Yes
+            End If
+        Next
+        If Busy OrElse Closing OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
+        Busy = True
+        For Each S As String In Steps
+            RunStep(S)
+        Next
+        Closing = True
+        Window.Close()
+    End Sub
+
+    Private Function Field(ByVal Name As String) As Object
+        Return GetType(ServiceUtility.Main).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window)
+    End Function
+
+    Private Function Ctl(Of T As Control)(ByVal Name As String) As T
+        Return CType(Window.Controls.Find(Name, True)(0), T)
+    End Function
+
+    Private Function Item(ByVal Name As String, ByVal Items As ToolStripItemCollection) As ToolStripItem
+        For Each I As ToolStripItem In Items
+            If I.Name = Name Then Return I
+            If TypeOf I Is ToolStripDropDownItem Then
+                Dim Found As ToolStripItem = Item(Name, CType(I, ToolStripDropDownItem).DropDownItems)
+                If Found IsNot Nothing Then Return Found
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    Private Function Kind(ByVal C As Color) As String
+        If C = CType(Field("Color_SystemService"), Color) Then Return "system"
+        If C = CType(Field("Color_OtherService"), Color) Then Return "other"
+        If C = CType(Field("Color_Device"), Color) Then Return "device"
+        Return C.ToString()
+    End Function
+
+    Private Sub RunStep(ByVal S As String)
+        Dim Words As String() = S.Split(New Char() {" "c}, 2)
+        Dim List As ListView = Ctl(Of ListView)("ListView1")
+        Select Case Words(0)
+            Case "list"
+                For Each Row As ListViewItem In List.Items
+                    Output.WriteLine(String.Join(vbTab, "row", Row.SubItems(3).Text, Row.Text, Kind(Row.BackColor), Row.SubItems(2).Text))
+                Next
+            Case "click"
+                Dim Found As ToolStripItem = Item(Words(1), Ctl(Of MenuStrip)("MenuStrip1").Items)
+                If Found Is Nothing Then Found = Item(Words(1), Ctl(Of ToolStrip)("ToolStrip1").Items)
+                Found.PerformClick()
+            Case "select"
+                For Each Row As ListViewItem In List.Items
+                    Row.Selected = (Row.SubItems(3).Text = Words(1))
+                Next
+                Output.WriteLine(String.Join(vbTab, "details", Ctl(Of TextBox)("TextBox1").Text, Ctl(Of TextBox)("TextBox2").Text, Ctl(Of TextBox)("TextBox3").Text, Ctl(Of TextBox)("TextBox4").Text))
+                For Each Tree As String In {"TreeView1", "TreeView2"}
+                    For Each Node As TreeNode In Ctl(Of TreeView)(Tree).Nodes
+                        Output.WriteLine(String.Join(vbTab, Tree, Node.Text))
+                    Next
+                Next
+            Case "find"
+                CType(Item("ToolStripComboBox2", Ctl(Of ToolStrip)("ToolStrip1").Items), ToolStripComboBox).Text = Words(1)
+                For Each Row As ListViewItem In List.SelectedItems
+                    Output.WriteLine(String.Join(vbTab, "found", Row.SubItems(3).Text))
+                Next
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Runs the program from a scratch copy of this folder with the given registry folder and
+    ''' steps, and hands back the lines written, once it has closed.
+    ''' </summary>
+    Friend Function Run(ByVal RegistryPath As String, ByVal ParamArray StepList As String()) As String()
+        Dim Dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        CopyFolder(AppDomain.CurrentDomain.BaseDirectory, Dir)
+        Directory.CreateDirectory(Path.Combine(Dir, "ImagePoints"))
+        Directory.CreateDirectory(Path.Combine(Dir, "Archive"))
+        Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
+        Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(StepList).Select(Function(A) """" & A & """")))
+        Info.UseShellExecute = False
+        Info.WorkingDirectory = Dir
+        Info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryPath
+        Using P As Process = Process.Start(Info)
+            If Not P.WaitForExit(120000) Then P.Kill()
+        End Using
+        LastFolder = Dir
+        Return If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
+    End Function
+
+    ''' <summary> The scratch program folder of the last run. </summary>
+    Friend LastFolder As String
+
+    Private Sub CopyFolder(ByVal From As String, ByVal [To] As String)
+        Directory.CreateDirectory([To])
+        For Each F As String In Directory.GetFiles(From)
+            File.Copy(F, Path.Combine([To], Path.GetFileName(F)))
+        Next
+        For Each D As String In Directory.GetDirectories(From)
+            CopyFolder(D, Path.Combine([To], Path.GetFileName(D)))
+        Next
+    End Sub
+End Module
