@@ -1,5 +1,6 @@
 Imports System.Diagnostics
 Imports System.Linq
+Imports System.Drawing
 Imports System.Reflection
 Imports System.Windows.Forms
 
@@ -40,15 +41,16 @@ Friend Module MainDriver
     Private Sub Play(ByVal sender As Object, ByVal e As EventArgs)
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf F Is ServiceUtility.LicenseDialog Then
-                CType(F, ServiceUtility.LicenseDialog).Button1.PerformClick()
+                CType(F.Controls.Find("Button1", True)(0), Button).PerformClick()
             ElseIf TypeOf F Is ServiceUtility.LicensePopupDialog Then
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
                 Window = CType(F, ServiceUtility.Main)
             ElseIf F.Modal Then
-                ' Any other question (the close confirmation) is answered Yes and noted.
+                ' Any other question (the close confirmation) is answered Yes and noted; the bug
+                ' report of an unhandled error ends the program.
                 Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text)
-                F.DialogResult = DialogResult.Yes
+                F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
         If Busy OrElse Closing OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
@@ -132,7 +134,7 @@ Friend Module MainDriver
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryPath
         Using P As Process = Process.Start(Info)
-            If Not P.WaitForExit(120000) Then P.Kill()
+            If Not P.WaitForExit(60000) Then P.Kill()
         End Using
         LastFolder = Dir
         Return If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
