@@ -87,7 +87,6 @@ Partial Public Class Main
             SC.Type = MS.ServiceType
             SC.Status = MS.Status
             SC.CanPauseAndContinue = MS.CanPauseAndContinue
-            SC.CanShutdown = MS.CanShutdown
             SC.CanStop = MS.CanStop
         Catch ex As Exception
             Return Nothing

@@ -56,6 +56,7 @@ Friend Module MainDriver
         If Busy OrElse Closing OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
         For Each S As String In Steps
+            Output.WriteLine("step" & vbTab & S)
             RunStep(S)
         Next
         Closing = True
