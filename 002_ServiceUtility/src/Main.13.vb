@@ -372,6 +372,19 @@ Partial Public Class Main
         End With
     End Sub
 
+    ''' <summary>
+    ''' Empties the stored settings, so that LoadOptions gives every option its default; the path
+    ''' of a licence key file is kept.
+    ''' </summary>
+    Private Sub ToolStripMenuItem159_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem159.Click
+        If MsgBox(Res.GetString("301", Lang_G), MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        Dim LicensePath As Object = XMLres.MainNode.GetValue("License", "PathToFile", "")
+        XMLres.RemoveAll()
+        XMLres.MainNode.SetValue("License", "PathToFile", LicensePath)
+        LoadOptions()
+        AllRefresh()
+    End Sub
+
     ''' <summary> Puts the window back to the size Load gives it when none is saved. </summary>
     Private Sub ToolStripMenuItem164_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem164.Click
         Me.WindowState = FormWindowState.Normal
