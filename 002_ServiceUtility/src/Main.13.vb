@@ -59,24 +59,22 @@ Partial Public Class Main
         SystemService.Clear()
         OtherService.Clear()
         Device.Clear()
-        Dim rk As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services")
         Dim SC As ServiceClass
         For Each MS As ServiceController In ServiceController.GetServices
-            SC = GetServiceValues(MS, rk)
+            SC = GetServiceValues(MS)
             If SC Is Nothing Then Continue For
             If IsSystemService(SC.Name) Then SystemService.Add(SC) Else OtherService.Add(SC)
         Next
         For Each MS As ServiceController In ServiceController.GetDevices
-            SC = GetServiceValues(MS, rk)
+            SC = GetServiceValues(MS)
             If SC IsNot Nothing Then Device.Add(SC)
         Next
-        If rk IsNot Nothing Then rk.Close()
     End Sub
 
-    Private Shared Function GetServiceValues(ByVal MS As ServiceController, ByVal rk As RegistryKey) As ServiceClass
+    Private Shared Function GetServiceValues(ByVal MS As ServiceController) As ServiceClass
         Dim SC As New ServiceClass
         Try
-            Using Key As RegistryKey = rk.OpenSubKey(MS.ServiceName, False)
+            Using Key As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\" & MS.ServiceName, False)
                 SC.ImagePath = Convert.ToString(Key.GetValue("ImagePath"))
                 SC.Description = Convert.ToString(Key.GetValue("Description"))
                 ' A missing Start value is read as 2, as the monitoring scan reads it.

@@ -55,12 +55,18 @@ Friend Module MainDriver
         Next
         If Busy OrElse Closing OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
-        For Each S As String In Steps
-            Output.WriteLine("step" & vbTab & S)
-            RunStep(S)
-        Next
+        Try
+            For Each S As String In Steps
+                Output.WriteLine("step" & vbTab & S)
+                RunStep(S)
+            Next
+        Catch ex As Exception
+            Output.WriteLine("error" & vbTab & ex.ToString().Replace(vbLf, " "))
+        End Try
         Closing = True
-        Window.Close()
+        ' File > Close (the close box only hides to the tray); once this tick is over, so that the
+        ' questions asked on closing get their answers.
+        Window.BeginInvoke(New MethodInvoker(AddressOf Item("ToolStripMenuItem15", Ctl(Of MenuStrip)("MenuStrip1").Items).PerformClick))
     End Sub
 
     Private Function Field(ByVal Name As String) As Object

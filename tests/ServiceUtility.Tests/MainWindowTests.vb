@@ -39,7 +39,10 @@ Public Class MainWindowTests
         Assert.Equal(
             {"afd", "apache2.2", "backupagent", "cdrom", "fdc", "lanmanserver", "lanmanworkstation", "mrxsmb", "mysql", "seclogon", "srv", "tcpip", "upnphost", "winmgmt", "wuauserv"},
             Rows(Lines, 1).Select(Function(R) R(0)).OrderBy(Function(N) N, StringComparer.Ordinal).ToArray())
-        Assert.Contains("details" & vbTab & "lanmanworkstation" & vbTab & "Workstation" & vbTab & "%SystemRoot%\system32\svchost.exe -k netsvcs", Lines.Select(Function(L) String.Join(vbTab, L.Split(CChar(vbTab)).Take(4))))
+        ' The image path is an expandable value: %SystemRoot% is expanded as the registry reads it.
+        Dim Details As String() = Lines.Single(Function(L) L.StartsWith("details" & vbTab)).Split(CChar(vbTab))
+        Assert.Equal({"lanmanworkstation", "Workstation"}, Details.Skip(1).Take(2).ToArray())
+        Assert.EndsWith("\system32\svchost.exe -k netsvcs", Details(3))
         Assert.Equal({"SMB MiniRedirector Wrapper and Engine", "TCP/IP Protocol Driver"}, Lines.Where(Function(L) L.StartsWith("TreeView1" & vbTab)).Select(Function(L) L.Substring(10)).OrderBy(Function(N) N).ToArray())
         Assert.Equal({"Backup Agent", "Universal Plug and Play Device Host"}, Lines.Where(Function(L) L.StartsWith("TreeView2" & vbTab)).Select(Function(L) L.Substring(10)).OrderBy(Function(N) N).ToArray())
         ' Closing saves the settings, and the next start takes them up: no first-start dialog then.
