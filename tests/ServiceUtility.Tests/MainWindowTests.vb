@@ -6,15 +6,12 @@ Imports System.Linq
 ''' </summary>
 Public Class MainWindowTests
 
-    ''' <summary> A scratch copy of the sample registry, for MONO_REGISTRY_PATH. </summary>
+    ''' <summary> A scratch copy of the sample registry (copied beside the tests), for one run. </summary>
     Private Shared Function ScratchSample() As String
-        Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(Root, "stubs", "Registry"))
-            Root = Path.GetDirectoryName(Root.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
+        Dim Sample As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Registry")
         Dim Scratch As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        For Each F As String In Directory.GetFiles(Path.Combine(Root, "stubs", "Registry"), "*", SearchOption.AllDirectories)
-            Dim Target As String = Scratch & F.Substring(Path.Combine(Root, "stubs", "Registry").Length)
+        For Each F As String In Directory.GetFiles(Sample, "*", SearchOption.AllDirectories)
+            Dim Target As String = Path.Combine(Scratch, F.Substring(Sample.Length + 1))
             Directory.CreateDirectory(Path.GetDirectoryName(Target))
             File.Copy(F, Target)
         Next
