@@ -126,12 +126,15 @@ Friend Module MainDriver
     End Sub
 
     ''' <summary>
-    ''' Runs the program from a scratch copy of this folder with the given registry folder and
-    ''' steps, and hands back the lines written, once it has closed.
+    ''' Runs the program from a scratch copy of this folder, on a scratch copy of the sample service
+    ''' database (Registry\ beside the tests), with the given steps; once it has closed, hands back
+    ''' the lines written (and keeps the Config.xml it saved in LastConfig). Both copies are removed.
     ''' </summary>
-    Friend Function Run(ByVal RegistryPath As String, ByVal ParamArray StepList As String()) As String()
+    Friend Function Run(ByVal ParamArray StepList As String()) As String()
         Dim Dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Dim RegistryDir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         CopyFolder(AppDomain.CurrentDomain.BaseDirectory, Dir)
+        CopyFolder(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Registry"), RegistryDir)
         Directory.CreateDirectory(Path.Combine(Dir, "ImagePoints"))
         Directory.CreateDirectory(Path.Combine(Dir, "Archive"))
         Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
@@ -139,16 +142,19 @@ Friend Module MainDriver
         Info.UseShellExecute = False
         Info.WorkingDirectory = Dir
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryPath
+        Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
         Using P As Process = Process.Start(Info)
             If Not P.WaitForExit(60000) Then P.Kill()
         End Using
-        LastFolder = Dir
-        Return If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
+        Dim Lines As String() = If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
+        LastConfig = If(File.Exists(Path.Combine(Dir, "Config.xml")), File.ReadAllText(Path.Combine(Dir, "Config.xml")), Nothing)
+        Directory.Delete(Dir, True)
+        Directory.Delete(RegistryDir, True)
+        Return Lines
     End Function
 
-    ''' <summary> The scratch program folder of the last run. </summary>
-    Friend LastFolder As String
+    ''' <summary> The Config.xml that the last run saved. </summary>
+    Friend LastConfig As String
 
     Private Sub CopyFolder(ByVal From As String, ByVal [To] As String)
         Directory.CreateDirectory([To])

@@ -2,21 +2,9 @@ Imports System.Linq
 
 ''' <summary>
 ''' ServiceUtility's main window (002), each test running the program as a user starts it, on a
-''' scratch copy of the sample service database (stubs/Registry).
+''' scratch copy of the sample service database (stubs/Registry), through MainDriver.
 ''' </summary>
 Public Class MainWindowTests
-
-    ''' <summary> A scratch copy of the sample registry (copied beside the tests), for one run. </summary>
-    Private Shared Function ScratchSample() As String
-        Dim Sample As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Registry")
-        Dim Scratch As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        For Each F As String In Directory.GetFiles(Sample, "*", SearchOption.AllDirectories)
-            Dim Target As String = Path.Combine(Scratch, F.Substring(Sample.Length + 1))
-            Directory.CreateDirectory(Path.GetDirectoryName(Target))
-            File.Copy(F, Target)
-        Next
-        Return Scratch
-    End Function
 
     ''' <summary> The "row" lines of the list shown after the given step: name, caption, kind. </summary>
     Private Shared Function Rows(ByVal Lines As String(), ByVal AfterStep As Integer) As String()()
@@ -31,7 +19,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub StartsListsTheSampleAndShowsTheSelectedServicesDetails()
-        Dim Lines As String() = MainDriver.Run(ScratchSample(), "list", "select lanmanworkstation")
+        Dim Lines As String() = MainDriver.Run("list", "select lanmanworkstation")
         Assert.DoesNotContain(Lines, Function(L) L.StartsWith("error") OrElse L.Contains("BugDialog"))
         Assert.Equal(
             {"afd", "apache2.2", "backupagent", "cdrom", "fdc", "lanmanserver", "lanmanworkstation", "mrxsmb", "mysql", "seclogon", "srv", "tcpip", "upnphost", "winmgmt", "wuauserv"},
@@ -44,12 +32,14 @@ Public Class MainWindowTests
         Assert.Equal({"Backup Agent", "Universal Plug and Play Device Host"}, Lines.Where(Function(L) L.StartsWith("TreeView2" & vbTab)).Select(Function(L) L.Substring(10)).OrderBy(Function(N) N).ToArray())
         ' Closing saves the settings, and the next start takes them up: no first-start dialog then.
         Assert.Equal("closed", Lines.Last())
-        Assert.Contains("<First><StartUp>False</StartUp></First>", File.ReadAllText(Path.Combine(MainDriver.LastFolder, "Config.xml")).Replace(" ", ""))
+        Dim Config As New Xml.XmlDocument
+        Config.LoadXml(MainDriver.LastConfig)
+        Assert.Equal("False", Config.SelectSingleNode("//First/StartUp").InnerText)
     End Sub
 
     <Fact>
     Public Sub ListsEachKindInItsColourAndTheViewFiltersRebuildTheList()
-        Dim Lines As String() = MainDriver.Run(ScratchSample(), "list", "click ToolStripMenuItem9", "list", "click ToolStripMenuItem10", "list")
+        Dim Lines As String() = MainDriver.Run("list", "click ToolStripMenuItem9", "list", "click ToolStripMenuItem10", "list")
         ' Other services, then system services (by name, the fixed list), then drivers.
         Dim Kinds As String() = Rows(Lines, 1).Select(Function(R) R(0) & "=" & R(2)).ToArray()
         Assert.Equal(
@@ -64,7 +54,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub FindSelectsTheFirstRowThatBeginsWithTheText()
         ' By service name (the default), case sensitive; then by caption.
-        Dim Lines As String() = MainDriver.Run(ScratchSample(), "find lanman", "find LANMAN", "click ToolStripMenuItem64", "find Secondary")
+        Dim Lines As String() = MainDriver.Run("find lanman", "find LANMAN", "click ToolStripMenuItem64", "find Secondary")
         Assert.Equal({"found" & vbTab & "lanmanserver", "found" & vbTab & "lanmanserver", "found" & vbTab & "seclogon"}, Lines.Where(Function(L) L.StartsWith("found")).ToArray())
     End Sub
 End Class
