@@ -133,12 +133,15 @@ Public Class PrivateFontsTests
 End Class
 
 Public Class HelperTests
+    Public Sub New()
+        ScratchRegistry.Use()
+    End Sub
+
     <Fact>
     Public Sub RegisterExtensionWritesTheClassAndItsOpenCommand()
-        ' The test run points MONO_REGISTRY_PATH (HKEY_CLASSES_ROOT lives there) at a scratch folder.
-        Assert.False(String.IsNullOrEmpty(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH")))
         Dim Ext As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Assert.True(Helper.RegisterExtension(Ext, "Test." & Ext, "/opt/app/Win32Icons.dll", 1, "/opt/app/ServiceUtility.exe", "-ip", "Image point"))
+        Assert.True(Directory.Exists(Path.Combine(ScratchRegistry.Use(), "ClassesRoot", "." & Ext)))
 
         Assert.Equal("Test." & Ext, Registry.ClassesRoot.OpenSubKey("." & Ext).GetValue(""))
         Dim ClassKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("Test." & Ext)
