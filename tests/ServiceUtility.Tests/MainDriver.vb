@@ -53,8 +53,13 @@ Friend Module MainDriver
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
-        If Busy OrElse Closing OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
+        If Busy OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
+        ' The steps run once this tick is over, so that the dialogs they open get their answers.
+        Window.BeginInvoke(New MethodInvoker(AddressOf RunSteps))
+    End Sub
+
+    Private Sub RunSteps()
         Try
             For Each S As String In Steps
                 Output.WriteLine("step" & vbTab & S)
@@ -63,10 +68,9 @@ Friend Module MainDriver
         Catch ex As Exception
             Output.WriteLine("error" & vbTab & ex.ToString().Replace(vbLf, " "))
         End Try
+        ' File > Close (the close box only hides to the tray).
         Closing = True
-        ' File > Close (the close box only hides to the tray); once this tick is over, so that the
-        ' questions asked on closing get their answers.
-        Window.BeginInvoke(New MethodInvoker(AddressOf Item("ToolStripMenuItem15", Ctl(Of MenuStrip)("MenuStrip1").Items).PerformClick))
+        Item("ToolStripMenuItem15", Ctl(Of MenuStrip)("MenuStrip1").Items).PerformClick()
     End Sub
 
     Private Function Field(ByVal Name As String) As Object
@@ -144,7 +148,8 @@ Friend Module MainDriver
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
         Using P As Process = Process.Start(Info)
-            If Not P.WaitForExit(60000) Then P.Kill()
+            If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
+            LastExitCode = P.ExitCode
         End Using
         Dim Lines As String() = If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
         LastConfig = If(File.Exists(Path.Combine(Dir, "Config.xml")), File.ReadAllText(Path.Combine(Dir, "Config.xml")), Nothing)
@@ -153,8 +158,9 @@ Friend Module MainDriver
         Return Lines
     End Function
 
-    ''' <summary> The Config.xml that the last run saved. </summary>
+    ''' <summary> The Config.xml that the last run saved, and how its process ended. </summary>
     Friend LastConfig As String
+    Friend LastExitCode As Integer
 
     Private Sub CopyFolder(ByVal From As String, ByVal [To] As String)
         Directory.CreateDirectory([To])

@@ -32,6 +32,7 @@ Public Class MainWindowTests
         Assert.Equal({"Backup Agent", "Universal Plug and Play Device Host"}, Lines.Where(Function(L) L.StartsWith("TreeView2" & vbTab)).Select(Function(L) L.Substring(10)).OrderBy(Function(N) N).ToArray())
         ' Closing saves the settings, and the next start takes them up: no first-start dialog then.
         Assert.Equal("closed", Lines.Last())
+        Assert.Equal(0, MainDriver.LastExitCode)
         Dim Config As New Xml.XmlDocument
         Config.LoadXml(MainDriver.LastConfig)
         Assert.Equal("False", Config.SelectSingleNode("//First/StartUp").InnerText)
