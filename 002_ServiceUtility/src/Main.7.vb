@@ -167,11 +167,11 @@ Partial Public Class Main
 
         rk.Close()
 
-        If ToolStripMenuItem35.Checked Then
+        If ToolStripMenuItem36.Checked Then
             Monitoring_ChangeValues(NewMonitoring_OtherService, Monitoring_OtherService)
         End If
 
-        If ToolStripMenuItem36.Checked Then
+        If ToolStripMenuItem35.Checked Then
             Monitoring_ChangeValues(NewMonitoring_SystemService, Monitoring_SystemService)
         End If
 

@@ -285,11 +285,11 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub ToolStripButton24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton24.Click
         ToolStripMenuItem88.Checked = ToolStripButton24.Checked
     End Sub
 
-    Private Sub ToolStripMenuItem88_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem88_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem88.CheckedChanged
         ' Setting Checked in code does not raise the button's Click, so mirroring the state back
         ' and forth does not loop.
         ToolStripButton24.Checked = ToolStripMenuItem88.Checked
@@ -384,12 +384,12 @@ Partial Public Class Main
         End With
     End Sub
 
-    Private Sub ToolStripButton23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton23.Click
         PrepareRemoveInvalidService()
     End Sub
 
 
-    Private Sub ToolStripMenuItem87_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem87_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem87.Click
         PrepareRemoveInvalidService()
     End Sub
 
@@ -434,7 +434,9 @@ Partial Public Class Main
         Next
     End Sub
 
-    Private Sub ToolStripMenuItem77_78_79_80_81_82_83_84_85_86_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem77_78_79_80_81_82_83_84_85_86_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem77.Click, ToolStripMenuItem78.Click, _
+        ToolStripMenuItem79.Click, ToolStripMenuItem80.Click, ToolStripMenuItem81.Click, ToolStripMenuItem82.Click, ToolStripMenuItem83.Click, _
+        ToolStripMenuItem84.Click, ToolStripMenuItem85.Click, ToolStripMenuItem86.Click
         Monitoring_AutoHideSplashWindowIntervalIndex = Convert.ToInt32(DirectCast(sender, ToolStripMenuItem).Tag)
     End Sub
 
@@ -673,7 +675,9 @@ Partial Public Class Main
         Next
     End Sub
 
-    Private Sub ToolStripMenuItem93_94_95_96_97_08_99_100_101_102_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem93_94_95_96_97_08_99_100_101_102_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem93.Click, ToolStripMenuItem94.Click, _
+        ToolStripMenuItem95.Click, ToolStripMenuItem96.Click, ToolStripMenuItem97.Click, ToolStripMenuItem98.Click, ToolStripMenuItem99.Click, _
+        ToolStripMenuItem100.Click, ToolStripMenuItem101.Click, ToolStripMenuItem102.Click
 
         ' Restarting the tick count makes the new archive interval apply in full from now.
         Archive_TimeIndex = 0
@@ -681,7 +685,9 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub ToolStripMenuItem104_105_106_107_108_109_110_111_112_113_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem104_105_106_107_108_109_110_111_112_113_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem104.Click, ToolStripMenuItem105.Click, _
+        ToolStripMenuItem106.Click, ToolStripMenuItem107.Click, ToolStripMenuItem108.Click, ToolStripMenuItem109.Click, ToolStripMenuItem110.Click, _
+        ToolStripMenuItem111.Click, ToolStripMenuItem112.Click, ToolStripMenuItem113.Click
 
         Archive_FileQueueIndex = Convert.ToInt32(DirectCast(sender, ToolStripMenuItem).Tag)
 
@@ -690,7 +696,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub ToolStripMenuItem91_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem91_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem91.Click
         ToolStripButton27.Checked = ToolStripMenuItem91.Checked
         ' The menu item and the toolbar button mirror each other. Either one switches the archive
         ' timer on or off.
@@ -702,13 +708,13 @@ Partial Public Class Main
         Archive_Timer.Enabled = ToolStripButton27.Checked
     End Sub
 
-    Private Sub ToolStripMenuItem92_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem92_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem92.DropDownOpening
         For Each Item As ToolStripMenuItem In ToolStripMenuItem92.DropDown.Items
             Item.Checked = (Convert.ToInt32(Item.Tag) = Archive_IntervalIndex)
         Next
     End Sub
 
-    Private Sub ToolStripMenuItem103_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem103_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem103.DropDownOpening
         For Each Item As ToolStripMenuItem In ToolStripMenuItem103.DropDown.Items
             Item.Checked = (Convert.ToInt32(Item.Tag) = Archive_FileQueueIndex)
         Next

@@ -174,33 +174,36 @@ Namespace System.ServiceProcess
         End Function
 
         ''' <summary>The key of this service, found by service name or else by display name.</summary>
+        ''' <remarks>
+        ''' The Services key is left open: under Mono, closing a key makes every other open handle to
+        ''' it stale, and the program holds its own handle to that key while it reads the services.
+        ''' </remarks>
         Private Function OpenKey() As RegistryKey
-            Using Services As RegistryKey = Registry.LocalMachine.OpenSubKey(ServicesKey)
-                If Services IsNot Nothing AndAlso Not String.IsNullOrEmpty(_Name) Then
-                    Dim Key As RegistryKey = Services.OpenSubKey(_Name)
-                    If Key IsNot Nothing Then Return Key
-                    For Each Name As String In Services.GetSubKeyNames()
-                        Key = Services.OpenSubKey(Name)
-                        If String.Equals(Convert.ToString(Key.GetValue("DisplayName")), _Name, StringComparison.OrdinalIgnoreCase) Then Return Key
-                        Key.Close()
-                    Next
-                End If
-            End Using
+            Dim Services As RegistryKey = Registry.LocalMachine.OpenSubKey(ServicesKey)
+            If Services IsNot Nothing AndAlso Not String.IsNullOrEmpty(_Name) Then
+                Dim Key As RegistryKey = Services.OpenSubKey(_Name)
+                If Key IsNot Nothing Then Return Key
+                For Each Name As String In Services.GetSubKeyNames()
+                    Key = Services.OpenSubKey(Name)
+                    If String.Equals(Convert.ToString(Key.GetValue("DisplayName")), _Name, StringComparison.OrdinalIgnoreCase) Then Return Key
+                    Key.Close()
+                Next
+            End If
             Fail(1060, String.Format("Service {0} was not found on computer '.'.", _Name))
             Return Nothing
         End Function
 
         ''' <summary>The services whose Type shares a bit with Types.</summary>
+        ''' <remarks>The Services key is left open, as in OpenKey.</remarks>
         Private Shared Function All(ByVal Types As Integer) As ServiceController()
             Dim Found As New List(Of ServiceController)
-            Using Services As RegistryKey = Registry.LocalMachine.OpenSubKey(ServicesKey)
-                If Services Is Nothing Then Return Found.ToArray()
-                For Each Name As String In Services.GetSubKeyNames()
-                    Using Key As RegistryKey = Services.OpenSubKey(Name)
-                        If (CInt(Key.GetValue("Type", 0)) And Types) <> 0 Then Found.Add(New ServiceController(Name))
-                    End Using
-                Next
-            End Using
+            Dim Services As RegistryKey = Registry.LocalMachine.OpenSubKey(ServicesKey)
+            If Services Is Nothing Then Return Found.ToArray()
+            For Each Name As String In Services.GetSubKeyNames()
+                Using Key As RegistryKey = Services.OpenSubKey(Name)
+                    If (CInt(Key.GetValue("Type", 0)) And Types) <> 0 Then Found.Add(New ServiceController(Name))
+                End Using
+            Next
             Return Found.ToArray()
         End Function
 
