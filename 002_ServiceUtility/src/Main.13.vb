@@ -264,10 +264,12 @@ Partial Public Class Main
         ListView6.Items.Clear()
         For Each Path As String In Directory.GetFiles(Application.StartupPath & "\" & Archive_Directory, "*." & SUIP_FileExtension)
             Dim sm As MetadataFileClass = GetSpecMetadataFromFile(Path)
-            Dim LVI As ListViewItem = ListView6.Items.Add(IO.Path.GetFileNameWithoutExtension(Path))
+            ' The row is filled before it is added: the list sorts each added row by its date.
+            Dim LVI As New ListViewItem(IO.Path.GetFileNameWithoutExtension(Path))
             LVI.SubItems.Add(sm.CreateDate.ToString)
             LVI.SubItems.Add(If(sm.AllowDelete, "", Lang.Deny))
             LVI.SubItems.Add(sm.Description)
+            ListView6.Items.Add(LVI)
             LVI.Tag = Path
             LVI.BackColor = Color_AutomaticImagePoint
             If Not sm.AllowDelete Then
@@ -301,6 +303,7 @@ Partial Public Class Main
         If ListView6.SelectedItems.Count = 0 Then Exit Sub
         Dim Path As String = Convert.ToString(ListView6.SelectedItems(0).Tag)
         TabControl3.SelectedTab = TabPage5
+        IP_AddNewPath(Path)
         For i As Integer = 0 To ComboBox4.Items.Count - 1
             If Convert.ToString(ComboBox4.Items.Item(i).Tag) = Path Then
                 ComboBox4.SelectedIndex = i

@@ -455,6 +455,7 @@ Partial Public Class Main
         End If
         ' The log file is written on every event, not batched.
         LoadOrSaveMonitoringLogFile(False)
+        Monitoring_UpdateLog()
         ' This flag reflects only the latest event and tells the timer whether to skip the sound.
         Monitoring_IsMessageWindowShow = False
         ' Popups appear when ToolStripMenuItem130 is checked, or when a popup window is already

@@ -21,6 +21,9 @@ Friend Module MainDriver
     Private Window As ServiceUtility.Main
     Private Busy As Boolean
     Private Closing As Boolean
+    ''' <summary> What to do in the next dialog of a type ("answer" step), and the dialogs so answered. </summary>
+    Private Answers As New Dictionary(Of String, String())
+    Private Answered As New List(Of Form)
 
     <STAThread()>
     Sub Main(ByVal Args As String())
@@ -46,6 +49,12 @@ Friend Module MainDriver
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
                 Window = CType(F, ServiceUtility.Main)
+            ElseIf Answered.Contains(F) Then
+            ElseIf Answers.ContainsKey(F.GetType().Name) Then
+                Answered.Add(F)
+                Dim Ops As String() = Answers(F.GetType().Name)
+                Answers.Remove(F.GetType().Name)
+                F.BeginInvoke(New MethodInvoker(Sub() Answer(F, Ops)))
             ElseIf F.Modal Then
                 ' Any other question (the close confirmation) is answered Yes and noted; the bug
                 ' report of an unhandled error ends the program.
@@ -126,7 +135,109 @@ Friend Module MainDriver
                 For Each Row As ListViewItem In List.SelectedItems
                     Output.WriteLine(String.Join(vbTab, "found", Row.SubItems(3).Text))
                 Next
+            Case "wait"
+                ' Lets the window's timers run for the given milliseconds.
+                Dim Until As Date = Now.AddMilliseconds(CInt(Words(1)))
+                Do While Now < Until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+            Case "selected"
+                ' The selected tab of a tab control, or the Tag of a combo box's selected item.
+                Dim C As Control = Ctl(Of Control)(Words(1))
+                If TypeOf C Is TabControl Then
+                    Output.WriteLine(String.Join(vbTab, "selected", CType(C, TabControl).SelectedTab.Name))
+                Else
+                    Output.WriteLine(String.Join(vbTab, "selected", Path.GetFileName(Convert.ToString(CallByName(CType(C, ComboBox).SelectedItem, "Tag", CallType.Get)))))
+                End If
+            Case "tick"
+                ' Turns the check box of the list view rows that hold the text over.
+                Dim Args As String() = Words(1).Split(New Char() {" "c}, 2)
+                For Each Row As ListViewItem In Ctl(Of ListView)(Args(0)).Items
+                    If Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(I) I.Text = Args(1)) Then Row.Checked = Not Row.Checked
+                Next
+            Case "item"
+                ' Whether a menu or toolbar item is enabled and checked.
+                Dim Found As ToolStripItem = Item(Words(1), Ctl(Of MenuStrip)("MenuStrip1").Items)
+                If Found Is Nothing Then Found = Item(Words(1), Ctl(Of ToolStrip)("ToolStrip1").Items)
+                Dim Checked As Boolean = If(TypeOf Found Is ToolStripButton, CType(Found, ToolStripButton).Checked, TypeOf Found Is ToolStripMenuItem AndAlso CType(Found, ToolStripMenuItem).Checked)
+                Output.WriteLine(String.Join(vbTab, "item", Words(1), If(Found.Enabled, "enabled", "disabled"), If(Checked, "checked", "unchecked")))
+            Case "press"
+                Ctl(Of Button)(Words(1)).PerformClick()
+            Case "tab"
+                Ctl(Of TabControl)("TabControl3").SelectedIndex = CInt(Words(1))
+            Case "rows"
+                ' Each row of a list view: checked, kept from deletion or marked, then its texts.
+                For Each Row As ListViewItem In Ctl(Of ListView)(Words(1)).Items
+                    Dim Marks As String = If(Row.Checked, "x", "-") & If(Row.SubItems.Count > 1 AndAlso Row.SubItems(1).BackColor = CType(Field("Color_EmptyService"), Color), "m", "")
+                    Output.WriteLine(String.Join(vbTab, {"rows", Words(1), Marks}.Concat(Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(I) I.Text))))
+                Next
+            Case "pick"
+                ' Selects the rows of a list view whose texts hold the given one (or the row at an index).
+                Dim Args As String() = Words(1).Split(New Char() {" "c}, 2)
+                For Each Row As ListViewItem In Ctl(Of ListView)(Args(0)).Items
+                    Row.Selected = If(IsNumeric(Args(1)), Row.Index = CInt(Args(1)), Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(I) I.Text = Args(1)))
+                Next
+            Case "raise"
+                ' Raises an event of a control or component of the window, as a user's action does.
+                Dim Args As String() = Words(1).Split(" "c)
+                Dim Target As Object = GetType(ServiceUtility.Main).GetProperty(Args(0), BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window)
+                Dim E As EventArgs = If(Args(1).StartsWith("Mouse"), New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0), EventArgs.Empty)
+                Target.GetType().GetMethod("On" & Args(1), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {E.GetType()}, Nothing).Invoke(Target, {E})
+            Case "answer"
+                ' answer <dialog type> <op>... : in the next such dialog, "check <text>|*" ticks
+                ' rows of its ListView1, "click <button>" clicks.
+                Dim Args As String() = Words(1).Split(" "c)
+                Answers(Args(0)) = Args.Skip(1).ToArray()
+            Case "registry"
+                ' registry <service> <value> <number>: sets (making the key if need be) a number
+                ' under the service's key, as another program does; registry <service> delete.
+                Dim Args As String() = Words(1).Split(" "c)
+                Using Services As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services", True)
+                    If Args(1) = "delete" Then
+                        Services.DeleteSubKeyTree(Args(0))
+                    Else
+                        Using Key As Microsoft.Win32.RegistryKey = Services.CreateSubKey(Args(0))
+                            Key.SetValue(Args(1), CInt(Args(2)))
+                        End Using
+                    End If
+                End Using
+            Case "field"
+                ' field <name> <number>: sets a number the window keeps (e.g. a timer's count, to
+                ' shorten a wait).
+                Dim Args As String() = Words(1).Split(" "c)
+                GetType(ServiceUtility.Main).GetField(Args(0), BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Window, CInt(Args(1)))
+            Case "popups"
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If TypeOf F Is ServiceUtility.Monitoring_SplashWindow AndAlso F.Visible Then
+                        Output.WriteLine(String.Join(vbTab, "popup", F.GetType().GetField("EventText", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), F.GetType().GetField("_Name", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), CType(Field("Monitoring_Queue"), ICollection).Count, If(CBool(F.GetType().GetField("IsLastEventMode", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)), "last", "new")))
+                    End If
+                Next
+            Case "file"
+                ' The lines of a file beside the program, or the names in a folder there.
+                Dim Name As String = Path.Combine(Application.StartupPath, Words(1))
+                If Directory.Exists(Name) Then
+                    For Each F As String In Directory.GetFiles(Name).OrderBy(Function(N) N)
+                        Output.WriteLine(String.Join(vbTab, "file", Path.GetFileName(F)))
+                    Next
+                ElseIf File.Exists(Name) Then
+                    For Each Line As String In File.ReadAllLines(Name)
+                        Output.WriteLine(String.Join(vbTab, "file", Line.Trim()))
+                    Next
+                End If
         End Select
+    End Sub
+
+    Private Sub Answer(ByVal F As Form, ByVal Ops As String())
+        For i As Integer = 0 To Ops.Length - 2 Step 2
+            If Ops(i) = "check" Then
+                For Each Row As ListViewItem In CType(F.Controls.Find("ListView1", True)(0), ListView).Items
+                    If Ops(i + 1) = "*" OrElse Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(S) S.Text = Ops(i + 1)) Then Row.Checked = True
+                Next
+            ElseIf Ops(i) = "click" Then
+                CType(F.Controls.Find(Ops(i + 1), True)(0), Button).PerformClick()
+            End If
+        Next
     End Sub
 
     ''' <summary>
