@@ -49,7 +49,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub DynamCM_Monitoring_MarkDeleteService_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ToolStripButton24.Checked = Not ToolStripButton24.Checked
+        ToolStripMenuItem88.Checked = Not ToolStripMenuItem88.Checked
     End Sub
 
     Private Sub DynamCM_Archiving_Allow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
