@@ -84,7 +84,7 @@ Public Class ArchivingAndMonitoringTests
             "registry mysql Start 2", "wait 1500",
             "registry newsvc Type 16", "registry newsvc Start 3", "wait 1500", "tab 3", "rows ListView5",
             "registry newsvc delete", "wait 1500", "popups", "rows ListView7", "file Monitoring.log",
-            "raise NotifyIcon1 MouseMove", "wait 1500", "popups", "click ToolStripMenuItem86")
+            "popupclick DropDownButton1", "popups", "raise NotifyIcon1 MouseMove", "wait 1500", "popups", "click ToolStripMenuItem86")
         NoFault(Lines)
         Dim Expected As String() = {"Service deleted", "Service added", "Service start type changed", "Service stopped"}
         Assert.Equal(Expected, Events(Shown(Lines, "file Monitoring.log")))
@@ -97,8 +97,10 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal({"Service stopped" & vbTab & "apache2.2" & vbTab & "3" & vbTab & "new"}, Shown(Lines, "popups", 2))
         ' The added service joins the watch list, marked: it is not in the main list.
         Assert.Contains(Shown(Lines, "rows ListView5"), Function(R) R = "ListView5" & vbTab & "xm" & vbTab & vbTab & "newsvc" & vbTab & "newsvc")
-        ' Over the tray icon, the last event in a popup of its own, in place of the other.
-        Assert.Equal({"Service deleted" & vbTab & "newsvc" & vbTab & "3" & vbTab & "last"}, Shown(Lines, "popups", 3))
+        ' Closing it shows the next one; over the tray icon, the last event in a popup of its own,
+        ' in place of the other.
+        Assert.Equal({"Service start type changed" & vbTab & "mysql" & vbTab & "2" & vbTab & "new"}, Shown(Lines, "popups", 3))
+        Assert.Equal({"Service deleted" & vbTab & "newsvc" & vbTab & "2" & vbTab & "last"}, Shown(Lines, "popups", 4))
         Dim Config As New Xml.XmlDocument
         Config.LoadXml(MainDriver.LastConfig)
         Assert.Equal("0", Config.SelectSingleNode("//Monitoring/IntervalIndex").InnerText)

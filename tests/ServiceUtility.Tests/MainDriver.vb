@@ -162,6 +162,15 @@ Friend Module MainDriver
                 If Found Is Nothing Then Found = Item(Words(1), Ctl(Of ToolStrip)("ToolStrip1").Items)
                 Dim Checked As Boolean = If(TypeOf Found Is ToolStripButton, CType(Found, ToolStripButton).Checked, TypeOf Found Is ToolStripMenuItem AndAlso CType(Found, ToolStripMenuItem).Checked)
                 Output.WriteLine(String.Join(vbTab, "item", Words(1), If(Found.Enabled, "enabled", "disabled"), If(Checked, "checked", "unchecked")))
+            Case "popupclick"
+                ' Clicks a button of the monitoring popup (the one an event opened).
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If TypeOf F Is ServiceUtility.Monitoring_SplashWindow AndAlso F.Visible AndAlso Not CBool(F.GetType().GetField("IsLastEventMode", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)) Then
+                        Dim B As Control = F.Controls.Find(Words(1), True)(0)
+                        B.GetType().GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(B, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                        Exit For
+                    End If
+                Next
             Case "press"
                 Ctl(Of Button)(Words(1)).PerformClick()
             Case "tab"
