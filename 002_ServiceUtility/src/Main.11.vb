@@ -215,9 +215,9 @@ Partial Public Class Main
                     ' The server executable is written unquoted and without arguments. The main
                     ' executable is quoted so the -start argument stays separate from a path with
                     ' spaces.
-                    RK.SetValue(PName, Application.StartupPath & "\" & "ServiceUtilityStartUpServer" & ".exe")
+                    RK.SetValue(PName, IO.Path.Combine(Application.StartupPath, "ServiceUtilityStartUpServer" & ".exe"))
                 Else
-                    RK.SetValue(PName, """" & Application.StartupPath & "\" & "ServiceUtility" & ".exe" & """" & " " & "-start")
+                    RK.SetValue(PName, """" & IO.Path.Combine(Application.StartupPath, "ServiceUtility" & ".exe") & """" & " " & "-start")
                 End If
             Else
                 ' Passing False means a missing value is not an error.

@@ -364,7 +364,8 @@ Partial Public Class Main
         ToolStripMenuItem120.Checked = ToolStripButton4.Checked
     End Sub
 
-    Private Sub ToolStripMenuItem161_163_165_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem161.Click, ToolStripMenuItem163.Click, ToolStripMenuItem165.Click
+    ''' <summary> Options that are loaded, saved and read, turned over by a click. </summary>
+    Private Sub ToolStripMenuItem161_163_165_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem161.Click, ToolStripMenuItem163.Click, ToolStripMenuItem165.Click, ToolStripMenuItem38.Click, ToolStripMenuItem62.Click, ToolStripMenuItem63.Click, ToolStripMenuItem18.Click, ToolStripMenuItem19.Click
         With CType(sender, ToolStripMenuItem)
             .Checked = Not .Checked
         End With

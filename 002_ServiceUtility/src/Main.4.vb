@@ -473,8 +473,8 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Only IOException is caught here. Any other exception from Process.Start reaches the
-    ''' caller.
+    ''' A help file that cannot be opened (Process.Start throws Win32Exception) is named in
+    ''' message 146. Any other exception from Process.Start reaches the caller.
     ''' </summary>
     Private Sub OpenServiceHelp()
         ' The help file name follows the selected language. For example, "Russian" gives
@@ -482,21 +482,20 @@ Partial Public Class Main
         Dim ServiceHelp As String = Application.StartupPath & "\Language\Services_" & Res.SelectedNameLanguage & ".chm"
         Try
             Diagnostics.Process.Start(ServiceHelp)
-        Catch ex As System.IO.IOException
-            Res.GetString("146", ServiceHelp, Lang_G)
+        Catch ex As System.ComponentModel.Win32Exception
+            MsgBox(Res.GetString("146", ServiceHelp, Lang_G), MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
     ''' <summary>
     ''' This works the same way as OpenServiceHelp, but for Language\Help_&lt;language&gt;.chm.
-    ''' Only IOException is caught.
     ''' </summary>
     Private Sub OpenHelp()
         Dim Help As String = Application.StartupPath & "\Language\Help_" & Res.SelectedNameLanguage & ".chm"
         Try
             Diagnostics.Process.Start(Help)
-        Catch ex As System.IO.IOException
-            Res.GetString("146", Help, Lang_G)
+        Catch ex As System.ComponentModel.Win32Exception
+            MsgBox(Res.GetString("146", Help, Lang_G), MsgBoxStyle.Exclamation)
         End Try
     End Sub
 

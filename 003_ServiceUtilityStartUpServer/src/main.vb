@@ -21,7 +21,7 @@ Public Class main
         ' The configured index must be 0 to 3 and picks a delay in seconds; the default index 1
         ' gives 60 seconds.
         DelayTime = DelaysArray(Convert.ToInt32(XMLres.MainNode.GetValue("StartUp", "DelayIndex", 1)))
-        PathToFile = Application.StartupPath & "\ServiceUtility.exe"
+        PathToFile = Path.Combine(Application.StartupPath, "ServiceUtility.exe")
 
         Thread = New Threading.Thread(AddressOf Main_Thread)
         ' increase priority performance thread

@@ -41,7 +41,7 @@ Friend Module MainDriver
     Private Sub Play(ByVal sender As Object, ByVal e As EventArgs)
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf F Is ServiceUtility.LicenseDialog Then
-                CType(F.Controls.Find("Button1", True)(0), Button).PerformClick()
+                AnswerLicenseDialog(F)
             ElseIf TypeOf F Is ServiceUtility.LicensePopupDialog Then
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
@@ -49,7 +49,7 @@ Friend Module MainDriver
             ElseIf F.Modal Then
                 ' Any other question (the close confirmation) is answered Yes and noted; the bug
                 ' report of an unhandled error ends the program.
-                Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text)
+                Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text & MessageText(F))
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
@@ -126,6 +126,43 @@ Friend Module MainDriver
                 For Each Row As ListViewItem In List.SelectedItems
                     Output.WriteLine(String.Join(vbTab, "found", Row.SubItems(3).Text))
                 Next
+            Case "type"
+                ' type <control> <text>: sets a text box as a user types into it.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                Ctl(Of Control)(Parts(0)).Text = If(Parts.Length > 1, Parts(1), "")
+            Case "text"
+                Output.WriteLine(String.Join(vbTab, "text", Words(1), Ctl(Of Control)(Words(1)).Text))
+            Case "checked"
+                ' checked <item>...: the check marks of menu items (main or tray menu).
+                For Each Name As String In Words(1).Split(" "c)
+                    Output.WriteLine(String.Join(vbTab, "checked", Name, CType(MenuItem(Name), ToolStripMenuItem).Checked.ToString()))
+                Next
+            Case "tray"
+                ' tray <item>: clicks an item of the tray icon's menu; "tray icon": a left click on the icon.
+                If Words(1) = "icon" Then
+                    GetType(NotifyIcon).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Field("_NotifyIcon1"), New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                Else
+                    MenuItem(Words(1)).PerformClick()
+                End If
+            Case "visible"
+                Output.WriteLine(String.Join(vbTab, "visible", Window.Visible.ToString(), CType(Field("_NotifyIcon1"), NotifyIcon).Visible.ToString()))
+            Case "closebox"
+                ' The window's close box: a user's close, not File > Close.
+                Window.Close()
+            Case "key"
+                ' key <text>: the next licence dialog gets this key typed and OK clicked.
+                LicenseKey = Words(1)
+            Case "forms"
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    Output.WriteLine(String.Join(vbTab, "form", F.GetType().FullName, F.Text))
+                Next
+            Case "field"
+                Output.WriteLine(String.Join(vbTab, "field", Words(1), Convert.ToString(Field(Words(1)))))
+            Case "run"
+                ' The autostart value the program keeps under HKEY_CURRENT_USER.
+                Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+                    Output.WriteLine(String.Join(vbTab, "run", If(Key Is Nothing, "", Convert.ToString(Key.GetValue("ServiceUtility", "")))))
+                End Using
         End Select
     End Sub
 
@@ -142,25 +179,69 @@ Friend Module MainDriver
         Directory.CreateDirectory(Path.Combine(Dir, "ImagePoints"))
         Directory.CreateDirectory(Path.Combine(Dir, "Archive"))
         Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
-        Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(StepList).Select(Function(A) """" & A & """")))
-        Info.UseShellExecute = False
-        Info.WorkingDirectory = Dir
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
-        Using P As Process = Process.Start(Info)
-            If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
-            LastExitCode = P.ExitCode
-        End Using
-        Dim Lines As String() = If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
+        ' A "restart" step closes the program and starts it again on the same folders.
+        Dim Lines As New List(Of String)
+        Dim Runs As New List(Of List(Of String)) From {New List(Of String)}
+        For Each S As String In StepList
+            If S = "restart" Then Runs.Add(New List(Of String)) Else Runs.Last().Add(S)
+        Next
+        For Each RunSteps As List(Of String) In Runs
+            If RunSteps IsNot Runs(0) Then Lines.Add("restart")
+            Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(RunSteps).Select(Function(A) """" & A & """")))
+            Info.UseShellExecute = False
+            Info.WorkingDirectory = Dir
+            Info.EnvironmentVariables("MONO_IOMAP") = "all"
+            Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
+            ' HKEY_CURRENT_USER lives under $HOME/.mono/registry: a scratch one per run.
+            Info.EnvironmentVariables("HOME") = RegistryDir
+            Using P As Process = Process.Start(Info)
+                If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
+                LastExitCode = P.ExitCode
+            End Using
+            If File.Exists(OutputFile) Then Lines.AddRange(File.ReadAllLines(OutputFile)) : File.Delete(OutputFile)
+        Next
         LastConfig = If(File.Exists(Path.Combine(Dir, "Config.xml")), File.ReadAllText(Path.Combine(Dir, "Config.xml")), Nothing)
         Directory.Delete(Dir, True)
         Directory.Delete(RegistryDir, True)
-        Return Lines
+        Return Lines.ToArray()
     End Function
 
     ''' <summary> The Config.xml that the last run saved, and how its process ended. </summary>
     Friend LastConfig As String
     Friend LastExitCode As Integer
+
+    Private LicenseKey As String
+
+    ''' <summary>
+    ''' The first-start licence dialog goes on with OK; a key given by the "key" step is typed and
+    ''' OK clicked once (after this tick, so that its messages get answered); otherwise Cancel.
+    ''' </summary>
+    Private Sub AnswerLicenseDialog(ByVal F As Form)
+        Dim Box As Control = F.Controls.Find("TextBox1", True)(0)
+        Dim OK As Button = CType(F.Controls.Find("Button1", True)(0), Button)
+        If LicenseKey IsNot Nothing Then
+            Box.Text = LicenseKey
+            LicenseKey = Nothing
+            F.BeginInvoke(New MethodInvoker(AddressOf OK.PerformClick))
+        ElseIf OK.Enabled AndAlso Box.Text = "" Then
+            OK.PerformClick()
+        ElseIf Not F.IsDisposed AndAlso F.Visible Then
+            F.DialogResult = DialogResult.Cancel
+        End If
+    End Sub
+
+    ''' <summary> The message of a message box (Mono's MessageBoxForm keeps it in msgbox_text). </summary>
+    Private Function MessageText(ByVal F As Form) As String
+        Dim Text As FieldInfo = F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(Text Is Nothing, "", vbTab & Convert.ToString(Text.GetValue(F)).Replace(vbCrLf, " ").Replace(vbLf, " "))
+    End Function
+
+    ''' <summary> An item of the main menu or of the tray icon's menu, by name. </summary>
+    Private Function MenuItem(ByVal Name As String) As ToolStripItem
+        Dim Found As ToolStripItem = Item(Name, Ctl(Of MenuStrip)("MenuStrip1").Items)
+        If Found Is Nothing Then Found = Item(Name, CType(Field("_ContextMenuStrip1"), ContextMenuStrip).Items)
+        Return Found
+    End Function
 
     Private Sub CopyFolder(ByVal From As String, ByVal [To] As String)
         Directory.CreateDirectory([To])
