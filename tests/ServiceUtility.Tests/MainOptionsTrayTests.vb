@@ -38,6 +38,14 @@ Public Class MainOptionsTrayTests
     End Sub
 
     <Fact>
+    Public Sub DefaultColorsAreSetAfterTheQuestionAndSurviveARestart()
+        Dim Lines As String() = MainDriver.Run("field Color_EmptyService", "click ToolStripMenuItem146", "field Color_EmptyService", "restart", "field Color_EmptyService")
+        NoErrors(Lines)
+        Assert.Contains(Values(Lines, "dialog"), Function(D) D.EndsWith(vbTab & "Reset all colors to their defaults?"))
+        Assert.Equal({"Color [LightSalmon]", "Color [Maroon]", "Color [Maroon]"}, Values(Lines, "field").Select(Function(V) V.Split(CChar(vbTab))(1)).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub StartWithTheSystemWritesTheLauncherOrTheProgramAndTheChosenDelay()
         Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem155", "click ToolStripMenuItem131", "run", "click ToolStripMenuItem132", "run", "click ToolStripMenuItem131", "run")
         NoErrors(Lines)
