@@ -21,9 +21,13 @@ Friend Module MainDriver
     Private Window As ServiceUtility.Main
     Private Busy As Boolean
     Private Closing As Boolean
+    Private Hidden As Boolean
 
     <STAThread()>
     Sub Main(ByVal Args As String())
+        ' "-start" before the output file is the program's own switch: it starts hidden in the tray.
+        Hidden = Args(0) = "-start"
+        If Hidden Then Args = Args.Skip(1).ToArray()
         Output = New StreamWriter(Args(0)) With {.AutoFlush = True}
         Steps = Args.Skip(1).ToArray()
         Dim Player As New Timer With {.Interval = 200}
@@ -53,7 +57,7 @@ Friend Module MainDriver
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
-        If Busy OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
+        If Busy OrElse Window Is Nothing OrElse Not (Window.Visible OrElse Hidden) OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
         ' The steps run once this tick is over, so that the dialogs they open get their answers.
         Window.BeginInvoke(New MethodInvoker(AddressOf RunSteps))
@@ -178,7 +182,8 @@ Friend Module MainDriver
         CopyFolder(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Registry"), RegistryDir)
         Directory.CreateDirectory(Path.Combine(Dir, "ImagePoints"))
         Directory.CreateDirectory(Path.Combine(Dir, "Archive"))
-        Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
+        ' The space makes Mono quote the file in the command line, which the program splits at quotes.
+        Dim OutputFile As String = Path.Combine(Dir, "driver output.txt")
         ' A "restart" step closes the program and starts it again on the same folders.
         Dim Lines As New List(Of String)
         Dim Runs As New List(Of List(Of String)) From {New List(Of String)}
@@ -187,7 +192,7 @@ Friend Module MainDriver
         Next
         For Each RunSteps As List(Of String) In Runs
             If RunSteps IsNot Runs(0) Then Lines.Add("restart")
-            Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(RunSteps).Select(Function(A) """" & A & """")))
+            Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe")}.Concat(RunSteps.Take(If(RunSteps.FirstOrDefault() = "-start", 1, 0))).Concat({OutputFile}).Concat(RunSteps.SkipWhile(Function(S) S = "-start")).Select(Function(A) """" & A & """")))
             Info.UseShellExecute = False
             Info.WorkingDirectory = Dir
             Info.EnvironmentVariables("MONO_IOMAP") = "all"

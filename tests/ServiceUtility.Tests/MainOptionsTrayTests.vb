@@ -68,6 +68,13 @@ Public Class MainOptionsTrayTests
     End Sub
 
     <Fact>
+    Public Sub StartedWithStartTheWindowStaysHiddenWithItsTrayIconUntilTheIconIsClicked()
+        Dim Lines As String() = MainDriver.Run("-start", "visible", "tray icon", "visible")
+        NoErrors(Lines)
+        Assert.Equal({"False" & vbTab & "True", "True" & vbTab & "True"}, Values(Lines, "visible"))
+    End Sub
+
+    <Fact>
     Public Sub HelpNamesTheFileItCannotOpenMailAndSiteGoOnAndAboutShows()
         Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem137", "click ToolStripMenuItem21", "click ToolStripMenuItem16", "click ToolStripMenuItem20", "click ToolStripMenuItem22", "forms")
         NoErrors(Lines)
