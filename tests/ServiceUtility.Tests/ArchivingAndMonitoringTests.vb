@@ -33,7 +33,7 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal("closed", Lines.Last())
     End Sub
 
-    Private Const ArchiveTick As String = "field Archive_TimeIndex 59"
+    Private Const ArchiveTick As String = "setfield Archive_TimeIndex 59"
     Private Const ArchiveWait As String = "wait 2000"
 
     <Fact>
@@ -157,7 +157,7 @@ Public Class ArchivingAndMonitoringTests
             "registry apache2.2 Start 3", "wait 1500", "popups",
             "tab 3", "pick ListView5 mysql", "click ToolStripButton22", "tick ListView5 apache2.2",
             "registry mysql Start 2", "registry apache2.2 Start 4", "wait 1500", "popups", "file Monitoring.log",
-            "field Monitoring_MaxCountLog 2", "click ToolStripButton1", "registry lanmanserver Start 4", "wait 1500", "file Monitoring.log",
+            "setfield Monitoring_MaxCountLog 2", "click ToolStripButton1", "registry lanmanserver Start 4", "wait 1500", "file Monitoring.log",
             "click ToolStripMenuItem42", "wait 1500", "file Monitoring.log")
         NoFault(Lines)
         Dim Names = Function(Text As String()) Text.Where(Function(L) L.StartsWith("Service name: ")).Select(Function(L) L.Substring(14)).ToArray()

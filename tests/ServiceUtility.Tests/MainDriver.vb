@@ -24,9 +24,13 @@ Friend Module MainDriver
     ''' <summary> What to do in the next dialog of a type ("answer" step), and the dialogs so answered. </summary>
     Private Answers As New Dictionary(Of String, String())
     Private Answered As New List(Of Form)
+    Private Hidden As Boolean
 
     <STAThread()>
     Sub Main(ByVal Args As String())
+        ' "-start" before the output file is the program's own switch: it starts hidden in the tray.
+        Hidden = Args(0) = "-start"
+        If Hidden Then Args = Args.Skip(1).ToArray()
         Output = New StreamWriter(Args(0)) With {.AutoFlush = True}
         Steps = Args.Skip(1).ToArray()
         Dim Player As New Timer With {.Interval = 200}
@@ -44,7 +48,7 @@ Friend Module MainDriver
     Private Sub Play(ByVal sender As Object, ByVal e As EventArgs)
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf F Is ServiceUtility.LicenseDialog Then
-                CType(F.Controls.Find("Button1", True)(0), Button).PerformClick()
+                AnswerLicenseDialog(F)
             ElseIf TypeOf F Is ServiceUtility.LicensePopupDialog Then
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
@@ -58,11 +62,11 @@ Friend Module MainDriver
             ElseIf F.Modal Then
                 ' Any other question (the close confirmation) is answered Yes and noted; the bug
                 ' report of an unhandled error ends the program.
-                Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text)
+                Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text & MessageText(F))
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
-        If Busy OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
+        If Busy OrElse Window Is Nothing OrElse Not (Window.Visible OrElse Hidden) OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
         ' The steps run once this tick is over, so that the dialogs they open get their answers.
         Window.BeginInvoke(New MethodInvoker(AddressOf RunSteps))
@@ -211,8 +215,8 @@ Friend Module MainDriver
                         End Using
                     End If
                 End Using
-            Case "field"
-                ' field <name> <number>: sets a number the window keeps (e.g. a timer's count, to
+            Case "setfield"
+                ' setfield <name> <number>: sets a number the window keeps (e.g. a timer's count, to
                 ' shorten a wait).
                 Dim Args As String() = Words(1).Split(" "c)
                 GetType(ServiceUtility.Main).GetField(Args(0), BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Window, CInt(Args(1)))
@@ -234,6 +238,43 @@ Friend Module MainDriver
                         Output.WriteLine(String.Join(vbTab, "file", Line.Trim()))
                     Next
                 End If
+            Case "type"
+                ' type <control> <text>: sets a text box as a user types into it.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                Ctl(Of Control)(Parts(0)).Text = If(Parts.Length > 1, Parts(1), "")
+            Case "text"
+                Output.WriteLine(String.Join(vbTab, "text", Words(1), Ctl(Of Control)(Words(1)).Text))
+            Case "checked"
+                ' checked <item>...: the check marks of menu items (main or tray menu).
+                For Each Name As String In Words(1).Split(" "c)
+                    Output.WriteLine(String.Join(vbTab, "checked", Name, CType(MenuItem(Name), ToolStripMenuItem).Checked.ToString()))
+                Next
+            Case "tray"
+                ' tray <item>: clicks an item of the tray icon's menu; "tray icon": a left click on the icon.
+                If Words(1) = "icon" Then
+                    GetType(NotifyIcon).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Field("_NotifyIcon1"), New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                Else
+                    MenuItem(Words(1)).PerformClick()
+                End If
+            Case "visible"
+                Output.WriteLine(String.Join(vbTab, "visible", Window.Visible.ToString(), CType(Field("_NotifyIcon1"), NotifyIcon).Visible.ToString()))
+            Case "closebox"
+                ' The window's close box: a user's close, not File > Close.
+                Window.Close()
+            Case "key"
+                ' key <text>: the next licence dialog gets this key typed and OK clicked.
+                LicenseKey = Words(1)
+            Case "forms"
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    Output.WriteLine(String.Join(vbTab, "form", F.GetType().FullName, F.Text))
+                Next
+            Case "field"
+                Output.WriteLine(String.Join(vbTab, "field", Words(1), Convert.ToString(Field(Words(1)))))
+            Case "run"
+                ' The autostart value the program keeps under HKEY_CURRENT_USER.
+                Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+                    Output.WriteLine(String.Join(vbTab, "run", If(Key Is Nothing, "", Convert.ToString(Key.GetValue("ServiceUtility", "")))))
+                End Using
         End Select
     End Sub
 
@@ -261,26 +302,71 @@ Friend Module MainDriver
         CopyFolder(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Registry"), RegistryDir)
         Directory.CreateDirectory(Path.Combine(Dir, "ImagePoints"))
         Directory.CreateDirectory(Path.Combine(Dir, "Archive"))
-        Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
-        Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(StepList).Select(Function(A) """" & A & """")))
-        Info.UseShellExecute = False
-        Info.WorkingDirectory = Dir
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
-        Using P As Process = Process.Start(Info)
-            If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
-            LastExitCode = P.ExitCode
-        End Using
-        Dim Lines As String() = If(File.Exists(OutputFile), File.ReadAllLines(OutputFile), New String() {})
+        ' The space makes Mono quote the file in the command line, which the program splits at quotes.
+        Dim OutputFile As String = Path.Combine(Dir, "driver output.txt")
+        ' A "restart" step closes the program and starts it again on the same folders.
+        Dim Lines As New List(Of String)
+        Dim Runs As New List(Of List(Of String)) From {New List(Of String)}
+        For Each S As String In StepList
+            If S = "restart" Then Runs.Add(New List(Of String)) Else Runs.Last().Add(S)
+        Next
+        For Each RunSteps As List(Of String) In Runs
+            If RunSteps IsNot Runs(0) Then Lines.Add("restart")
+            Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe")}.Concat(RunSteps.Take(If(RunSteps.FirstOrDefault() = "-start", 1, 0))).Concat({OutputFile}).Concat(RunSteps.SkipWhile(Function(S) S = "-start")).Select(Function(A) """" & A & """")))
+            Info.UseShellExecute = False
+            Info.WorkingDirectory = Dir
+            Info.EnvironmentVariables("MONO_IOMAP") = "all"
+            Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
+            ' HKEY_CURRENT_USER lives under $HOME/.mono/registry: a scratch one per run.
+            Info.EnvironmentVariables("HOME") = RegistryDir
+            Using P As Process = Process.Start(Info)
+                If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
+                LastExitCode = P.ExitCode
+            End Using
+            If File.Exists(OutputFile) Then Lines.AddRange(File.ReadAllLines(OutputFile)) : File.Delete(OutputFile)
+        Next
         LastConfig = If(File.Exists(Path.Combine(Dir, "Config.xml")), File.ReadAllText(Path.Combine(Dir, "Config.xml")), Nothing)
         Directory.Delete(Dir, True)
         Directory.Delete(RegistryDir, True)
-        Return Lines
+        Return Lines.ToArray()
     End Function
 
     ''' <summary> The Config.xml that the last run saved, and how its process ended. </summary>
     Friend LastConfig As String
     Friend LastExitCode As Integer
+
+    Private LicenseKey As String
+
+    ''' <summary>
+    ''' The first-start licence dialog goes on with OK; a key given by the "key" step is typed and
+    ''' OK clicked once (after this tick, so that its messages get answered); otherwise Cancel.
+    ''' </summary>
+    Private Sub AnswerLicenseDialog(ByVal F As Form)
+        Dim Box As Control = F.Controls.Find("TextBox1", True)(0)
+        Dim OK As Button = CType(F.Controls.Find("Button1", True)(0), Button)
+        If LicenseKey IsNot Nothing Then
+            Box.Text = LicenseKey
+            LicenseKey = Nothing
+            F.BeginInvoke(New MethodInvoker(AddressOf OK.PerformClick))
+        ElseIf OK.Enabled AndAlso Box.Text = "" Then
+            OK.PerformClick()
+        ElseIf Not F.IsDisposed AndAlso F.Visible Then
+            F.DialogResult = DialogResult.Cancel
+        End If
+    End Sub
+
+    ''' <summary> The message of a message box (Mono's MessageBoxForm keeps it in msgbox_text). </summary>
+    Private Function MessageText(ByVal F As Form) As String
+        Dim Text As FieldInfo = F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(Text Is Nothing, "", vbTab & Convert.ToString(Text.GetValue(F)).Replace(vbCrLf, " ").Replace(vbLf, " "))
+    End Function
+
+    ''' <summary> An item of the main menu or of the tray icon's menu, by name. </summary>
+    Private Function MenuItem(ByVal Name As String) As ToolStripItem
+        Dim Found As ToolStripItem = Item(Name, Ctl(Of MenuStrip)("MenuStrip1").Items)
+        If Found Is Nothing Then Found = Item(Name, CType(Field("_ContextMenuStrip1"), ContextMenuStrip).Items)
+        Return Found
+    End Function
 
     Private Sub CopyFolder(ByVal From As String, ByVal [To] As String)
         Directory.CreateDirectory([To])
