@@ -33,6 +33,8 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal("closed", Lines.Last())
     End Sub
 
+    ''' <summary> Long enough for a scan on the shortest interval (1 s). </summary>
+    Private Const Scan As String = "wait 2000"
     Private Const ArchiveTick As String = "setfield Archive_TimeIndex 59"
     Private Const ArchiveWait As String = "wait 2000"
 
@@ -79,12 +81,12 @@ Public Class ArchivingAndMonitoringTests
     Public Sub MonitoringReportsAStopAStartTypeChangeAndAServiceAddedAndDeleted()
         ' The shortest interval (1 s); the first scan takes the state, then: a stop through the
         ' program, a start type changed in the registry, a service key added, then deleted.
-        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", "wait 1500",
-            "select apache2.2", "answer Progress", "press Button2", "wait 1500", "popups",
-            "registry mysql Start 2", "wait 1500",
-            "registry newsvc Type 16", "registry newsvc Start 3", "wait 1500", "tab 3", "rows ListView5",
-            "registry newsvc delete", "wait 1500", "popups", "rows ListView7", "file Monitoring.log",
-            "popupclick DropDownButton1", "popups", "raise NotifyIcon1 MouseMove", "wait 1500", "popups", "click ToolStripMenuItem86")
+        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan,
+            "select apache2.2", "answer Progress", "press Button2", Scan, "popups",
+            "registry mysql Start 2", Scan,
+            "registry newsvc Type 16", "registry newsvc Start 3", Scan, "tab 3", "rows ListView5",
+            "registry newsvc delete", Scan, "popups", "rows ListView7", "file Monitoring.log",
+            "popupclick DropDownButton1", "popups", "raise NotifyIcon1 MouseMove", Scan, "popups", "click ToolStripMenuItem86")
         NoFault(Lines)
         Dim Expected As String() = {"Service deleted", "Service added", "Service start type changed", "Service stopped"}
         Assert.Equal(Expected, Events(Shown(Lines, "file Monitoring.log")))
@@ -109,10 +111,10 @@ Public Class ArchivingAndMonitoringTests
 
     <Fact>
     Public Sub TheWatchListTakesAndDropsServicesPrunesAndMarksTheGoneOnesAndTheLogIsCleared()
-        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", "wait 1500", "tab 3",
+        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan, "tab 3",
             "answer GetCurrentListServiceAndDeviceDialog check afd click Button1", "click ToolStripButton21", "rows ListView5",
             "pick ListView5 afd", "click ToolStripButton22", "rows ListView5",
-            "registry backupagent delete", "wait 1500", "click ToolStripButton5", "rows ListView5",
+            "registry backupagent delete", Scan, "click ToolStripButton5", "rows ListView5",
             "click ToolStripButton24", "rows ListView5", "click ToolStripMenuItem88", "rows ListView5",
             "answer Monitoring_RemoveInvalidServiceNameDialog check * click Button1 click Button2", "click ToolStripMenuItem87", "rows ListView5",
             "rows ListView7", "click ToolStripMenuItem124", "rows ListView7")
@@ -137,11 +139,11 @@ Public Class ArchivingAndMonitoringTests
         ' A start and a pause through the program; then system services unwatched (the first
         ' option): a system service's change is not reported, an other service's is; then other
         ' services unwatched too.
-        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", "wait 1500",
-            "select mysql", "answer Progress", "press Button1", "wait 1500",
-            "select lanmanserver", "answer Progress", "press Button3", "wait 1500",
-            "click ToolStripMenuItem35", "registry seclogon Start 2", "registry apache2.2 Start 3", "wait 1500", "file Monitoring.log",
-            "click ToolStripMenuItem36", "registry backupagent Start 3", "wait 1500", "file Monitoring.log")
+        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan,
+            "select mysql", "answer Progress", "press Button1", Scan,
+            "select lanmanserver", "answer Progress", "press Button3", Scan,
+            "click ToolStripMenuItem35", "registry seclogon Start 2", "registry apache2.2 Start 3", Scan, "file Monitoring.log",
+            "click ToolStripMenuItem36", "registry backupagent Start 3", Scan, "file Monitoring.log")
         NoFault(Lines)
         Dim Expected As String() = {"Service start type changed", "System service paused", "Service started"}
         For Each Log As String() In {Shown(Lines, "file Monitoring.log", 1), Shown(Lines, "file Monitoring.log", 2)}
@@ -153,12 +155,12 @@ Public Class ArchivingAndMonitoringTests
 
     <Fact>
     Public Sub UnwatchedAndSilencedEntriesMakeNoPopupMonitoringOffMakesNoEventAndTheLogKeepsItsLimit()
-        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", "wait 1500",
-            "registry apache2.2 Start 3", "wait 1500", "popups",
+        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan,
+            "registry apache2.2 Start 3", Scan, "popups",
             "tab 3", "pick ListView5 mysql", "click ToolStripButton22", "tick ListView5 apache2.2",
-            "registry mysql Start 2", "registry apache2.2 Start 4", "wait 1500", "popups", "file Monitoring.log",
-            "setfield Monitoring_MaxCountLog 2", "click ToolStripButton1", "registry lanmanserver Start 4", "wait 1500", "file Monitoring.log",
-            "click ToolStripMenuItem42", "wait 1500", "file Monitoring.log")
+            "registry mysql Start 2", "registry apache2.2 Start 4", Scan, "popups", "file Monitoring.log",
+            "setfield Monitoring_MaxCountLog 2", "click ToolStripButton1", "registry lanmanserver Start 4", Scan, "file Monitoring.log",
+            "click ToolStripMenuItem42", Scan, "file Monitoring.log")
         NoFault(Lines)
         Dim Names = Function(Text As String()) Text.Where(Function(L) L.StartsWith("Service name: ")).Select(Function(L) L.Substring(14)).ToArray()
         Assert.Equal({"Service start type changed" & vbTab & "apache2.2" & vbTab & "0" & vbTab & "new"}, Shown(Lines, "popups", 1))
