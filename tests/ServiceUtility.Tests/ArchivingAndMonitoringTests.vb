@@ -175,4 +175,15 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal({"lanmanserver", "apache2.2"}, Names(Log))
         Assert.Contains("Start type: Manual", Log)
     End Sub
+    <Fact>
+    Public Sub WithoutWarningsAboutChangesAtStartTheFirstScanTakesTheStateSilently()
+        ' Saved with the warning off and monitoring off; at the next start a change, then
+        ' monitoring on: the first scan reports nothing, the next change is reported.
+        Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", "click ToolStripMenuItem62", "click ToolStripButton1", "restart",
+            "registry apache2.2 Start 3", "click ToolStripButton1", Scan, "registry mysql Start 2", Scan, "file Monitoring.log")
+        NoFault(Lines)
+        Dim Log As String() = Shown(Lines, "file Monitoring.log")
+        Assert.Equal({"Service start type changed"}, Events(Log))
+        Assert.Contains("Service name: mysql", Log)
+    End Sub
 End Class
