@@ -135,6 +135,7 @@ Public Class ChangeFileDescriptionDialog
             refMain.SetSpecMetadataToFile(System.Convert.ToString(Me.ListView1.SelectedItems(0).Tag), TextBox1.Text, Main.MetadataTypeEnum.Description)
             refMain.SetSpecMetadataToFile(System.Convert.ToString(Me.ListView1.SelectedItems(0).Tag), Main.TypeImagePointFileEnum.Manual, Main.MetadataTypeEnum.Type)
             Me.IsTextChanged = False
+            RetOK = 1
         End If
 
     End Sub

@@ -263,10 +263,10 @@ Partial Public Class Main
         Dim Command As String()
         Dim selectImagePoint As Byte
 
-        ' The command line is split on double quotes, so text before the first quote is the
-        ' switch. For example, -ip "C:\a.ip" gives "-ip " and "C:\a.ip". Split always returns at
-        ' least one element, so Command(0) exists even when the command line is empty.
-        Command = Microsoft.VisualBasic.Command.Split(Convert.ToChar(""""))
+        ' The switch is the text before the first double quote or space, the rest its argument,
+        ' quoted or not: -ip "C:\a.ip" and -ip C:\a.ip both give "-ip" and the path. Split always
+        ' returns at least one element, so Command(0) exists even when the command line is empty.
+        Command = Microsoft.VisualBasic.Command.Split(New Char() {Convert.ToChar(""""), " "c}, 2)
         Select Case Command(0).Trim
             Case "-ip"
                 ' Adds the given image point path and selects the ComboBox4 item whose Tag matches

@@ -221,6 +221,7 @@ Public Class RecoveryDialog
             ProgressBar1.Visible = False
             refMain.ToolStripButton28.Enabled = True
             refMain.ToolStripMenuItem116.Enabled = True
+            refMain.UpdateStatusStripLabels()
         Else
             With ProgressBar1
                 .Value = 0

@@ -24,6 +24,9 @@ Friend Module MainDriver
 
     <STAThread()>
     Sub Main(ByVal Args As String())
+        ' A run that gives the program a command line of its own hands the output file and the
+        ' steps over in the environment.
+        If Environment.GetEnvironmentVariable("MAINDRIVER_STEPS") IsNot Nothing Then Args = Environment.GetEnvironmentVariable("MAINDRIVER_STEPS").Split(CChar(vbLf))
         Output = New StreamWriter(Args(0)) With {.AutoFlush = True}
         Steps = Args.Skip(1).ToArray()
         Dim Player As New Timer With {.Interval = 200}
@@ -39,6 +42,7 @@ Friend Module MainDriver
     End Sub
 
     Private Sub Play(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Top As Form = Nothing
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf F Is ServiceUtility.LicenseDialog Then
                 CType(F.Controls.Find("Button1", True)(0), Button).PerformClick()
@@ -46,6 +50,9 @@ Friend Module MainDriver
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
                 Window = CType(F, ServiceUtility.Main)
+            ElseIf F.Modal AndAlso Answers.Count > 0 Then
+                ' Answers given by an "answer" step go to the newest dialog, one each tick.
+                Top = F
             ElseIf F.Modal Then
                 ' Any other question (the close confirmation) is answered Yes and noted; the bug
                 ' report of an unhandled error ends the program.
@@ -53,6 +60,7 @@ Friend Module MainDriver
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
+        If Top IsNot Nothing Then Answer(Top, Answers.Dequeue())
         If Busy OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
         ' The steps run once this tick is over, so that the dialogs they open get their answers.
@@ -126,6 +134,98 @@ Friend Module MainDriver
                 For Each Row As ListViewItem In List.SelectedItems
                     Output.WriteLine(String.Join(vbTab, "found", Row.SubItems(3).Text))
                 Next
+            Case "answer"
+                ' The next dialogs get these answers, separated by "|", one each tick (see Answer).
+                For Each A As String In Words(1).Split("|"c)
+                    Answers.Enqueue(A)
+                Next
+            Case "rows"
+                ' Every row of a list, each cell marked as the comparison colours it (see Cell).
+                For Each Row As ListViewItem In Ctl(Of ListView)(Words(1)).Items
+                    Output.WriteLine("rows" & vbTab & Words(1) & vbTab & String.Join(vbTab, Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(C, I) Cell(Row, C, I))))
+                Next
+            Case "pick"
+                ' "pick ComboBox3 name": the entry of a list (of image points) with that text.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                Dim Box As Object = Ctl(Of ComboBox)(Parts(0))
+                For I As Integer = 0 To Box.Items.Count - 1
+                    Dim Entry As Object = Box.Items.Item(I)
+                    If If(TypeOf Entry Is String, Entry, Entry.Text).ToString().TrimStart(ChrW(9658), " "c) = Parts(1) Then Box.SelectedIndex = I
+                Next
+            Case "texts"
+                ' The text of each named control, or of the status bar.
+                For Each Name As String In Words(1).Split(" "c)
+                    If Name = "status" Then
+                        Output.WriteLine("text" & vbTab & Name & vbTab & String.Join(" | ", Ctl(Of StatusStrip)("StatusStrip1").Items.Cast(Of ToolStripItem).Select(Function(L) L.Text)))
+                    Else
+                        Output.WriteLine("text" & vbTab & Name & vbTab & Ctl(Of Control)(Name).Text.Replace(vbCrLf, " ").Replace(vbLf, " "))
+                    End If
+                Next
+            Case "tab"
+                Ctl(Of TabControl)("TabControl3").SelectedIndex = CInt(Words(1))
+            Case "mark"
+                ' "mark ListView4 name ...": selects the rows of those service names (column 3).
+                Dim Names As String() = Words(1).Split(" "c)
+                For Each Row As ListViewItem In Ctl(Of ListView)(Names(0)).Items
+                    Row.Selected = Names.Skip(1).Contains(Row.SubItems(3).Text)
+                Next
+            Case "wait"
+                ' Lets the window work (timers, e.g. a recovery) for the given milliseconds.
+                Dim Until As Date = Now.AddMilliseconds(CInt(Words(1)))
+                Do While Now < Until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+            Case "reg"
+                ' "reg name value": a value of a service's key, "reg name value data" sets it (as text),
+                ' "reg name" deletes the key.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 3)
+                Using Services As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services", True)
+                    If Parts.Length = 1 Then
+                        Services.DeleteSubKeyTree(Parts(0))
+                    ElseIf Parts.Length = 3 Then
+                        Using Key As Microsoft.Win32.RegistryKey = Services.OpenSubKey(Parts(0), True)
+                            Key.SetValue(Parts(1), Parts(2))
+                        End Using
+                    Else
+                        Using Key As Microsoft.Win32.RegistryKey = Services.OpenSubKey(Parts(0))
+                            Output.WriteLine(String.Join(vbTab, "reg", Parts(0), Parts(1), Key.GetValue(Parts(1))))
+                        End Using
+                    End If
+                End Using
+            Case "files"
+                ' The files of folders of the program's folder (or others), with their headers.
+                For Each Folder As String In Words(1).Split(" "c)
+                    For Each F As String In Directory.GetFiles(Path.Combine(Application.StartupPath, Folder)).OrderBy(Function(N) N, StringComparer.Ordinal)
+                        Dim Meta As Object = GetType(ServiceUtility.Main).GetMethod("GetSpecMetadataFromFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Window, {F})
+                        Output.WriteLine(String.Join(vbTab, "file", Folder, Path.GetFileName(F), Meta.Description, CInt(Meta.Type), Meta.AllowDelete))
+                    Next
+                Next
+            Case "copy"
+                ' "copy from to": a file from the program's folder to another place.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                File.Copy(Path.Combine(Application.StartupPath, Parts(0)), Parts(1), True)
+            Case "selected"
+                For Each Row As ListViewItem In Ctl(Of ListView)(Words(1)).SelectedItems
+                    Output.WriteLine(String.Join(vbTab, "selected", Words(1), Row.SubItems(3).Text))
+                Next
+            Case "items"
+                ' The entries of a list of image points: text, path, and which is selected.
+                Dim Box As Object = Ctl(Of ComboBox)(Words(1))
+                For I As Integer = 0 To Box.Items.Count - 1
+                    Output.WriteLine(String.Join(vbTab, "item", Words(1), Box.Items.Item(I).Text, Box.Items.Item(I).Tag, If(Box.SelectedIndex = I, "selected", "")))
+                Next
+            Case "press"
+                Ctl(Of Button)(Words(1)).PerformClick()
+            Case "edit"
+                ' "edit TextBox7 text": the description box's Edit command, new text, focus away.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                Dim Box As Object = Ctl(Of TextBox)(Parts(0))
+                Box.Focus()
+                Box.MenuItems(9).PerformClick()
+                Box.Text = Parts(1)
+                Ctl(Of Control)("ComboBox4").Focus()
+                Application.DoEvents()
         End Select
     End Sub
 
@@ -144,6 +244,10 @@ Friend Module MainDriver
         Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
         Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(StepList).Select(Function(A) """" & A & """")))
         Info.UseShellExecute = False
+        If ProgramArguments IsNot Nothing Then
+            Info.Arguments = Path.Combine(Dir, "ServiceUtility.Tests.exe") & " " & ProgramArguments
+            Info.EnvironmentVariables("MAINDRIVER_STEPS") = String.Join(vbLf, {OutputFile}.Concat(StepList))
+        End If
         Info.WorkingDirectory = Dir
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
@@ -171,4 +275,70 @@ Friend Module MainDriver
             CopyFolder(D, Path.Combine([To], Path.GetFileName(D)))
         Next
     End Sub
+
+    ''' <summary> Answers waiting for the next dialogs, and a command line for the program's next run. </summary>
+    Private ReadOnly Answers As New Queue(Of String)
+    Private ProgramArguments As String
+
+    ''' <summary> Runs the program with a command line of its own (e.g. "-ip path"); otherwise as Run. </summary>
+    Friend Function RunWithArguments(ByVal Arguments As String, ByVal ParamArray StepList As String()) As String()
+        ProgramArguments = Arguments
+        Try
+            Return Run(StepList)
+        Finally
+            ProgramArguments = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' One answer to a dialog: "Name=text" focuses the control and sets its text, "List+text" checks
+    ''' and "List#text" selects the list rows with a cell that contains text, "?Name" writes whether
+    ''' the control is enabled, "=Result" closes with that result, and a bare name clicks that
+    ''' button. A control is found by name, by its text without "&amp;", or by its type's name;
+    ''' "Key@2" is the second such control.
+    ''' </summary>
+    Private Sub Answer(ByVal F As Form, ByVal A As String)
+        Output.WriteLine("answer" & vbTab & F.GetType().Name & vbTab & A)
+        Dim Index As Integer = A.IndexOfAny(New Char() {"="c, "+"c, "#"c})
+        If A.StartsWith("=") Then
+            F.DialogResult = CType([Enum].Parse(GetType(DialogResult), A.Substring(1)), DialogResult)
+        ElseIf A.StartsWith("?") Then
+            Output.WriteLine(String.Join(vbTab, "enabled", A.Substring(1), Find(F, A.Substring(1)).Enabled))
+        ElseIf Index > 0 AndAlso A(Index) = "="c Then
+            Dim C As Control = Find(F, A.Substring(0, Index))
+            C.Focus()
+            C.Text = A.Substring(Index + 1)
+        ElseIf Index > 0 Then
+            For Each Row As ListViewItem In CType(Find(F, A.Substring(0, Index)), ListView).Items
+                Dim Hit As Boolean = Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(C) C.Text.Contains(A.Substring(Index + 1)))
+                If A(Index) = "+"c Then Row.Checked = Row.Checked OrElse Hit Else Row.Selected = Hit
+            Next
+        Else
+            ' The click runs after this tick, so that a dialog it opens gets its answers.
+            Dim B As Button = CType(Find(F, A), Button)
+            B.Focus()
+            F.BeginInvoke(New MethodInvoker(AddressOf B.PerformClick))
+        End If
+    End Sub
+
+    Private Function Find(ByVal Parent As Control, ByVal Key As String) As Control
+        Dim Parts As String() = Key.Split("@"c)
+        Return All(Parent).Where(Function(C) C.Name = Parts(0) OrElse C.Text.Replace("&", "") = Parts(0) OrElse C.GetType().Name = Parts(0)).ElementAt(If(Parts.Length > 1, CInt(Parts(1)) - 1, 0))
+    End Function
+
+    Private Function All(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(C) {C}.Concat(All(C)))
+    End Function
+
+    ''' <summary>
+    ''' A list cell's text, marked "~" where the comparison colours it changed, and the first cell
+    ''' "+" where the service is new and "-" where it was deleted since.
+    ''' </summary>
+    Private Function Cell(ByVal Row As ListViewItem, ByVal C As ListViewItem.ListViewSubItem, ByVal I As Integer) As String
+        If Row.UseItemStyleForSubItems Then Return C.Text
+        If C.BackColor = CType(Field("Color_ChangeItem"), Color) Then Return "~" & C.Text
+        If I = 0 AndAlso C.BackColor = CType(Field("Color_NewService"), Color) Then Return "+" & C.Text
+        If I = 0 AndAlso Row.BackColor = CType(Field("Color_DeleteService"), Color) Then Return "-" & C.Text
+        Return C.Text
+    End Function
 End Module
