@@ -60,7 +60,8 @@ Friend Module MainDriver
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
-        If Top IsNot Nothing Then Answer(Top, Answers.Dequeue())
+        ' "Type!" leaves a dialog of that type to close by itself.
+        If Top IsNot Nothing AndAlso Answers.Peek() <> Top.GetType().Name & "!" Then Answer(Top, Answers.Dequeue())
         If Busy OrElse Window Is Nothing OrElse Not Window.Visible OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
         ' The steps run once this tick is over, so that the dialogs they open get their answers.
@@ -242,7 +243,7 @@ Friend Module MainDriver
         Directory.CreateDirectory(Path.Combine(Dir, "ImagePoints"))
         Directory.CreateDirectory(Path.Combine(Dir, "Archive"))
         Dim OutputFile As String = Path.Combine(Dir, "driver.txt")
-        Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(StepList).Select(Function(A) """" & A & """")))
+        Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe"), OutputFile}.Concat(StepList).Select(Function(A) """" & A.Replace("""", "\""") & """")))
         Info.UseShellExecute = False
         If ProgramArguments IsNot Nothing Then
             Info.Arguments = Path.Combine(Dir, "ServiceUtility.Tests.exe") & " " & ProgramArguments
@@ -291,7 +292,8 @@ Friend Module MainDriver
     End Function
 
     ''' <summary>
-    ''' One answer to a dialog: "Name=text" focuses the control and sets its text, "List+text" checks
+    ''' One answer to a dialog ("Type!" waits until a dialog of that type has closed by itself, and
+    ''' then goes to the next one as no answer): "Name=text" focuses the control and sets its text, "List+text" checks
     ''' and "List#text" selects the list rows with a cell that contains text, "?Name" writes whether
     ''' the control is enabled, "=Result" closes with that result, and a bare name clicks that
     ''' button. A control is found by name, by its text without "&amp;", or by its type's name;
@@ -300,7 +302,8 @@ Friend Module MainDriver
     Private Sub Answer(ByVal F As Form, ByVal A As String)
         Output.WriteLine("answer" & vbTab & F.GetType().Name & vbTab & A)
         Dim Index As Integer = A.IndexOfAny(New Char() {"="c, "+"c, "#"c})
-        If A.StartsWith("=") Then
+        If A.EndsWith("!") Then
+        ElseIf A.StartsWith("=") Then
             F.DialogResult = CType([Enum].Parse(GetType(DialogResult), A.Substring(1)), DialogResult)
         ElseIf A.StartsWith("?") Then
             Output.WriteLine(String.Join(vbTab, "enabled", A.Substring(1), Find(F, A.Substring(1)).Enabled))
