@@ -79,19 +79,19 @@ Partial Public Class Main
         CreateService()
     End Sub
 
-    Private Sub DynamCM_CreateImagePoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DynamCM_CreateImagePoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click, ToolStripMenuItem26.Click
         CreateImagePoint(Application.StartupPath & "\ImagePoints", TypeImagePointFileEnum.Manual, False, False)
     End Sub
 
-    Private Sub DynamCM_AddLinkFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DynamCM_AddLinkFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click, ToolStripMenuItem27.Click
         AddReference()
     End Sub
 
-    Private Sub DynamCM_DeleteLinkFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DynamCM_DeleteLinkFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton15.Click, ToolStripMenuItem28.Click
         DeleteImagePoint()
     End Sub
 
-    Private Sub DynamCM_ChangeFileDescription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DynamCM_ChangeFileDescription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click, ToolStripMenuItem71.Click
         ChangeFileDescription()
     End Sub
 

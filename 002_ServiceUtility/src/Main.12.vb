@@ -212,7 +212,7 @@ Partial Public Class Main
 	Private Sub ToolStripMenuItem47_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem47.Click
 		ShowAbout()
 	End Sub
-	Private Sub ToolStripMenuItem40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem40.Click
+	Private Sub ToolStripMenuItem40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem40.Click, ToolStripMenuItem140.Click
 		CreateQuicklyImagePoint()
 	End Sub
 	Private Sub ToolStripMenuItem138_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem138.Click

@@ -226,26 +226,6 @@ Partial Public Class Main
         End With
     End Sub
 
-    Private Sub ToolStripButton7_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton7.Click, ToolStripMenuItem26.Click
-        CreateImagePoint(Application.StartupPath & "\ImagePoints", TypeImagePointFileEnum.Manual, False, False)
-    End Sub
-
-    Private Sub ToolStripButton8_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton8.Click, ToolStripMenuItem27.Click
-        AddReference()
-    End Sub
-
-    Private Sub ToolStripButton15_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton15.Click, ToolStripMenuItem28.Click
-        DeleteImagePoint()
-    End Sub
-
-    Private Sub ToolStripButton2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton2.Click, ToolStripMenuItem71.Click
-        ChangeFileDescription()
-    End Sub
-
-    Private Sub ToolStripMenuItem140_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem140.Click
-        CreateQuicklyImagePoint()
-    End Sub
-
     Private Sub ToolStripButton19_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton19.Click, ToolStripMenuItem59.Click
         CreateService()
     End Sub

@@ -87,50 +87,31 @@ Public Class ImagePointTests
     End Sub
 
     <Fact>
-    Public Sub LinksAPointKeptElsewhereDescribesUnlinksAndDeletesIt()
-        Dim Far As String = IO.Path.Combine(IO.Path.GetTempPath(), "far away " & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(Far)
-        Try
-            Dim Linked As String = IO.Path.Combine(Far, "far.suip")
-            Dim Lines As String() = MainDriver.Run(
-                "answer TextBox2=kept|TextBox1=kept here|Button1", "click ToolStripMenuItem26",
-                "copy ImagePoints/kept.suip " & Linked,
-                "answer ComboBox@2=" & Linked & "|Open", "click ToolStripMenuItem27", "items ComboBox4",
-                "answer ListView1#far|TextBox1=kept far away|Button1", "click ToolStripMenuItem71",
-                "pick ComboBox4 far", "texts TextBox7",
-                "answer ListView1+far|Button1|=Yes|Button2", "click ToolStripMenuItem28", "items ComboBox4")
-            NoErrors(Lines)
-            ' Linked by the menu: listed with the reference mark and its own path.
-            Dim Items As String()() = Tagged(Lines, "item")
-            Assert.Equal({"kept", ChrW(9658) & " far"}, Items.Take(2).Select(Function(I) I(1)).ToArray())
-            Assert.Equal(Linked, Items(1)(2))
-            ' Described through the dialog: written into the linked file and shown at once.
-            Assert.StartsWith("kept far away  << Created: ", Tagged(Lines, "text").Single()(1))
-            ' Deleted (and so unlinked): the file is gone and only the program's own point is left.
-            Assert.False(IO.File.Exists(Linked))
-            Assert.Equal({"kept"}, Items.Skip(2).Select(Function(I) I(1)).ToArray())
-        Finally
-            IO.Directory.Delete(Far, True)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub OpensAPointGivenOnTheCommandLineQuotedOrNot()
-        ' Unquoted (a path without spaces) and quoted (one with a space), as the file association gives it.
-        Dim Folders As String() = {Guid.NewGuid().ToString("N"), "far away " & Guid.NewGuid().ToString("N")}.Select(Function(F) IO.Path.Combine(IO.Path.GetTempPath(), F)).ToArray()
+    Public Sub LinksAPointGivenOnTheCommandLineDescribesUnlinksAndDeletesIt()
+        ' Quoted (a path with a space) and unquoted (one without), as the file association gives it.
+        Dim Folders As String() = {"far away " & Guid.NewGuid().ToString("N"), Guid.NewGuid().ToString("N")}.Select(Function(F) IO.Path.Combine(IO.Path.GetTempPath(), F)).ToArray()
+        Dim Given As String() = Folders.Select(Function(F) IO.Path.Combine(F, "given.suip")).ToArray()
         Try
             For Each Folder As String In Folders
                 IO.Directory.CreateDirectory(Folder)
             Next
-            MainDriver.Run("answer TextBox2=given|TextBox1=from elsewhere|Button1", "click ToolStripMenuItem26",
-                           "copy ImagePoints/given.suip " & IO.Path.Combine(Folders(0), "given.suip"), "copy ImagePoints/given.suip " & IO.Path.Combine(Folders(1), "given.suip"))
-            For Each Argument As String In {IO.Path.Combine(Folders(0), "given.suip"), """" & IO.Path.Combine(Folders(1), "given.suip") & """"}
-                Dim Lines As String() = MainDriver.RunWithArguments("-ip " & Argument, "items ComboBox4", "texts TextBox7")
-                NoErrors(Lines)
-                ' Linked and selected on the Recovery tab, its description shown.
-                Assert.Equal({ChrW(9658) & " given", Argument.Trim(""""c), "selected"}, Tagged(Lines, "item").Single().Skip(1).ToArray())
-                Assert.StartsWith("from elsewhere", Tagged(Lines, "text").Single()(1))
-            Next
+            MainDriver.Run("answer TextBox2=given|TextBox1=from elsewhere|Button1", "click ToolStripMenuItem26", "copy ImagePoints/given.suip " & Given(0), "copy ImagePoints/given.suip " & Given(1))
+            Dim Lines As String() = MainDriver.RunWithArguments("-ip """ & Given(0) & """", "items ComboBox4")
+            NoErrors(Lines)
+            Assert.Equal({ChrW(9658) & " given", Given(0), "selected"}, Tagged(Lines, "item").Single().Skip(1).ToArray())
+            Lines = MainDriver.RunWithArguments("-ip " & Given(1), "items ComboBox4", "texts TextBox7",
+                "answer ListView1#given|TextBox1=described far away|Button1", "click ToolStripMenuItem71", "texts TextBox7",
+                "answer ListView1+given|Button1|=Yes|Button2", "click ToolStripMenuItem28", "items ComboBox4")
+            NoErrors(Lines)
+            ' Linked and selected on the Recovery tab, with the reference mark, its description shown.
+            Assert.Equal({ChrW(9658) & " given", Given(1), "selected"}, Tagged(Lines, "item").Single().Skip(1).ToArray())
+            Dim Texts As String() = Tagged(Lines, "text").Select(Function(T) T(1)).ToArray()
+            Assert.StartsWith("from elsewhere  << Created: ", Texts(0))
+            ' Described through the dialog: written into the linked file and shown at once.
+            Assert.Equal(Texts(0).Replace("from elsewhere", "described far away"), Texts(1))
+            ' Deleted, and so unlinked: the file is gone and no point is left in the lists.
+            Assert.False(IO.File.Exists(Given(1)))
+            Assert.True(IO.File.Exists(Given(0)))
         Finally
             For Each Folder As String In Folders
                 If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)

@@ -293,7 +293,7 @@ Friend Module MainDriver
 
     ''' <summary>
     ''' One answer to a dialog ("Type!" waits until a dialog of that type has closed by itself, and
-    ''' then goes to the next one as no answer): "Name=text" focuses the control and sets its text, "List+text" checks
+    ''' then goes to the next one as no answer; "." lets a tick pass): "Name=text" focuses the control and sets its text, "List+text" checks
     ''' and "List#text" selects the list rows with a cell that contains text, "?Name" writes whether
     ''' the control is enabled, "=Result" closes with that result, and a bare name clicks that
     ''' button. A control is found by name, by its text without "&amp;", or by its type's name;
@@ -302,7 +302,7 @@ Friend Module MainDriver
     Private Sub Answer(ByVal F As Form, ByVal A As String)
         Output.WriteLine("answer" & vbTab & F.GetType().Name & vbTab & A)
         Dim Index As Integer = A.IndexOfAny(New Char() {"="c, "+"c, "#"c})
-        If A.EndsWith("!") Then
+        If A.EndsWith("!") OrElse A = "." Then
         ElseIf A.StartsWith("=") Then
             F.DialogResult = CType([Enum].Parse(GetType(DialogResult), A.Substring(1)), DialogResult)
         ElseIf A.StartsWith("?") Then
