@@ -87,31 +87,35 @@ Public Class ImagePointTests
     End Sub
 
     <Fact>
-    Public Sub LinksAPointGivenOnTheCommandLineDescribesUnlinksAndDeletesIt()
-        ' Quoted (a path with a space) and unquoted (one without), as the file association gives it.
+    Public Sub LinksPointsKeptElsewhereDescribesUnlinksAndDeletesThem()
+        ' Given on the command line quoted (a path with a space) and unquoted (one without), as the
+        ' file association gives it, and chosen through the menu.
         Dim Folders As String() = {"far away " & Guid.NewGuid().ToString("N"), Guid.NewGuid().ToString("N")}.Select(Function(F) IO.Path.Combine(IO.Path.GetTempPath(), F)).ToArray()
-        Dim Given As String() = Folders.Select(Function(F) IO.Path.Combine(F, "given.suip")).ToArray()
+        Dim Given As String() = {IO.Path.Combine(Folders(0), "given.suip"), IO.Path.Combine(Folders(1), "given.suip"), IO.Path.Combine(Folders(0), "chosen.suip")}
         Try
             For Each Folder As String In Folders
                 IO.Directory.CreateDirectory(Folder)
             Next
-            MainDriver.Run("answer TextBox2=given|TextBox1=from elsewhere|Button1", "click ToolStripMenuItem26", "copy ImagePoints/given.suip " & Given(0), "copy ImagePoints/given.suip " & Given(1))
-            Dim Lines As String() = MainDriver.RunWithArguments("-ip """ & Given(0) & """", "items ComboBox4")
-            NoErrors(Lines)
-            Assert.Equal({ChrW(9658) & " given", Given(0), "selected"}, Tagged(Lines, "item").Single().Skip(1).ToArray())
-            Lines = MainDriver.RunWithArguments("-ip " & Given(1), "items ComboBox4", "texts TextBox7",
-                "answer ListView1#given|TextBox1=described far away|Button1", "click ToolStripMenuItem71", "texts TextBox7",
-                "answer ListView1+given|Button1|=Yes|Button2", "click ToolStripMenuItem28", "items ComboBox4")
+            MainDriver.Run({"answer TextBox2=given|TextBox1=from elsewhere|Button1", "click ToolStripMenuItem26"}.Concat(Given.Select(Function(G) "copy ImagePoints/given.suip " & G)).ToArray())
+            Dim Lines As String() = MainDriver.RunWithArguments("-ip " & Given(1), "items ComboBox4", "texts TextBox7")
             NoErrors(Lines)
             ' Linked and selected on the Recovery tab, with the reference mark, its description shown.
             Assert.Equal({ChrW(9658) & " given", Given(1), "selected"}, Tagged(Lines, "item").Single().Skip(1).ToArray())
-            Dim Texts As String() = Tagged(Lines, "text").Select(Function(T) T(1)).ToArray()
-            Assert.StartsWith("from elsewhere  << Created: ", Texts(0))
+            Assert.StartsWith("from elsewhere  << Created: ", Tagged(Lines, "text").Single()(1))
+            Lines = MainDriver.RunWithArguments("-ip """ & Given(0) & """", "items ComboBox4",
+                "answer .|.|ComboBox@2=" & Given(2) & "|Open", "click ToolStripMenuItem27", "pick ComboBox4 chosen", "items ComboBox4", "texts TextBox7",
+                "answer ListView1#chosen|TextBox1=described far away|Button1", "click ToolStripMenuItem71", "texts TextBox7",
+                "answer ListView1+chosen|Button1|=Yes|Button2", "click ToolStripMenuItem28", "items ComboBox4")
+            NoErrors(Lines)
+            Dim Items As String()() = Tagged(Lines, "item")
+            Assert.Equal({ChrW(9658) & " given", Given(0), "selected"}, Items(0).Skip(1).ToArray())
+            Assert.Equal({ChrW(9658) & " chosen", Given(2), "selected"}, Items.Skip(1).Take(2).Single(Function(I) I(1).EndsWith("chosen")).Skip(1).ToArray())
             ' Described through the dialog: written into the linked file and shown at once.
+            Dim Texts As String() = Tagged(Lines, "text").Select(Function(T) T(1)).ToArray()
             Assert.Equal(Texts(0).Replace("from elsewhere", "described far away"), Texts(1))
-            ' Deleted, and so unlinked: the file is gone and no point is left in the lists.
-            Assert.False(IO.File.Exists(Given(1)))
-            Assert.True(IO.File.Exists(Given(0)))
+            ' Deleted, and so unlinked: that file is gone and the other point is left.
+            Assert.False(IO.File.Exists(Given(2)))
+            Assert.Equal({ChrW(9658) & " given"}, Items.Skip(3).Select(Function(I) I(1)).ToArray())
         Finally
             For Each Folder As String In Folders
                 If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)

@@ -252,6 +252,9 @@ Friend Module MainDriver
         Info.WorkingDirectory = Dir
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
+        ' A home of its own, with the Desktop folder where Mono's file dialogs start.
+        Directory.CreateDirectory(Path.Combine(Dir, "home", "Desktop"))
+        Info.EnvironmentVariables("HOME") = Path.Combine(Dir, "home")
         Using P As Process = Process.Start(Info)
             If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
             LastExitCode = P.ExitCode
