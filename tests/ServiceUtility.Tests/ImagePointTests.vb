@@ -23,12 +23,12 @@ Public Class ImagePointTests
     End Sub
 
     <Fact>
-    Public Sub CreatesNamedAndQuickPointsAndAnEmptyNameCannotBeConfirmed()
+    Public Sub CreatesNamedAndQuickPointsAndRefusesAnEmptyNameAndADefaultRecoveryFromThem()
         Dim Lines As String() = MainDriver.Run(
             "answer TextBox2=before|TextBox1=first point|Button1", "click ToolStripButton7",
             "click ToolStripMenuItem140",
             "answer TextBox2=|?Button1|Button2", "click ToolStripMenuItem26",
-            "files ImagePoints", "items ComboBox4")
+            "files ImagePoints", "items ComboBox4", "tab 2", "pick ComboBox4 before", "click ToolStripMenuItem34")
         NoErrors(Lines)
         ' The named point and the quick one (named by the time, described as such); the empty name
         ' leaves OK disabled, and Cancel writes nothing.
@@ -40,6 +40,8 @@ Public Class ImagePointTests
         ' Both are listed for recovery (and comparison), by name, with their paths.
         Assert.Equal(Files.Select(Function(F) IO.Path.GetFileNameWithoutExtension(F(1))).OrderBy(Function(N) N).ToArray(), Tagged(Lines, "item").Select(Function(I) I(1)).OrderBy(Function(N) N).ToArray())
         Assert.All(Tagged(Lines, "item"), Sub(I) Assert.EndsWith("ImagePoints/" & I(1) & ".suip", I(2).Replace("\", "/")))
+        ' A manual point is no default point: recovering the default state from it is refused.
+        Assert.Contains("dialog" & vbTab & "MessageBoxForm" & vbTab & "ServiceUtility" & vbTab & "This image point does not allow recovering system services.", Lines)
     End Sub
 
     <Fact>
