@@ -16,7 +16,7 @@ Public Class ArchivingAndMonitoringTests
             If Line.StartsWith("step" & vbTab) Then
                 If Line = "step" & vbTab & StepText Then Seen += 1
                 Inside = (Line = "step" & vbTab & StepText AndAlso Seen = Occurrence)
-            ElseIf Inside AndAlso Line.Contains(vbTab) AndAlso Not Line.StartsWith("dialog" & vbTab) Then
+            ElseIf Inside AndAlso Line.Contains(vbTab) AndAlso Not Line.StartsWith("dialog" & vbTab) AndAlso Not Line.StartsWith("answer" & vbTab) Then
                 Result.Add(Line.Substring(Line.IndexOf(vbTab) + 1))
             End If
         Next
@@ -43,23 +43,23 @@ Public Class ArchivingAndMonitoringTests
         ' The shortest interval (60 s) and queue (3); two points, the older kept from deletion,
         ' three more: the oldest deletable one goes.
         Dim Lines As String() = MainDriver.Run("tab 4", "click ToolStripMenuItem93", "click ToolStripMenuItem104",
-            ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, "rows ListView6",
-            "pick ListView6 1", "click ToolStripButton25", "rows ListView6", "item ToolStripButton25", "pick ListView6 0", "item ToolStripButton25",
-            ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, "rows ListView6",
-            "pick ListView6 0", "click ToolStripButton26", "file Archive",
-            "pick ListView6 0", "click ToolStripButton30", "file ImagePoints", "file Archive",
-            "pick ListView6 1", "raise ListView6 DoubleClick", "selected TabControl3", "selected ComboBox4", "rows ListView6")
+            ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, "checkrows ListView6",
+            "pickrow ListView6 1", "click ToolStripButton25", "checkrows ListView6", "item ToolStripButton25", "pickrow ListView6 0", "item ToolStripButton25",
+            ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, "checkrows ListView6",
+            "pickrow ListView6 0", "click ToolStripButton26", "file Archive",
+            "pickrow ListView6 0", "click ToolStripButton30", "file ImagePoints", "file Archive",
+            "pickrow ListView6 1", "raise ListView6 DoubleClick", "current TabControl3", "current ComboBox4", "checkrows ListView6")
         NoFault(Lines)
-        Dim First As String() = Shown(Lines, "rows ListView6", 1)
+        Dim First As String() = Shown(Lines, "checkrows ListView6", 1)
         Assert.Equal(2, First.Length)
         Assert.All(First, Sub(R) Assert.EndsWith(vbTab & vbTab & "Automatic image point", R))
         ' Kept from deletion: marked in its row, the button shows it; another row turns it back.
-        Dim Marked As String() = Shown(Lines, "rows ListView6", 2)
+        Dim Marked As String() = Shown(Lines, "checkrows ListView6", 2)
         Assert.Equal({"", "Denied"}, Marked.Select(Function(R) R.Split(CChar(vbTab))(4)).ToArray())
         Assert.Equal({"item" & vbTab & "ToolStripButton25" & vbTab & "enabled" & vbTab & "unchecked"}.Select(Function(L) L.Substring(5)).ToArray(), Shown(Lines, "item ToolStripButton25", 1))
         Assert.Equal({"ToolStripButton25" & vbTab & "enabled" & vbTab & "checked"}, Shown(Lines, "item ToolStripButton25", 2))
         ' Five points made, the marked one and the newest three deletable ones kept.
-        Dim Kept As String() = Shown(Lines, "rows ListView6", 3)
+        Dim Kept As String() = Shown(Lines, "checkrows ListView6", 3)
         Assert.Equal(4, Kept.Length)
         Assert.Equal(Marked(1).Split(CChar(vbTab))(2), Kept(3).Split(CChar(vbTab))(2))
         Assert.Equal({"", "", "", "Denied"}, Kept.Select(Function(R) R.Split(CChar(vbTab))(4)).ToArray())
@@ -68,8 +68,8 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal(Names.Skip(1).OrderBy(Function(N) N).ToArray(), Shown(Lines, "file Archive", 1).OrderBy(Function(N) N).ToArray())
         Assert.Equal({Names(1)}, Shown(Lines, "file ImagePoints"))
         Assert.Equal(Names.Skip(2).OrderBy(Function(N) N).ToArray(), Shown(Lines, "file Archive", 2).OrderBy(Function(N) N).ToArray())
-        Assert.Equal({"TabPage5"}, Shown(Lines, "selected TabControl3"))
-        Assert.Equal({Names(3)}, Shown(Lines, "selected ComboBox4"))
+        Assert.Equal({"TabPage5"}, Shown(Lines, "current TabControl3"))
+        Assert.Equal({Names(3)}, Shown(Lines, "current ComboBox4"))
         ' The chosen interval and queue are kept.
         Dim Config As New Xml.XmlDocument
         Config.LoadXml(MainDriver.LastConfig)
@@ -82,15 +82,15 @@ Public Class ArchivingAndMonitoringTests
         ' The shortest interval (1 s); the first scan takes the state, then: a stop through the
         ' program, a start type changed in the registry, a service key added, then deleted.
         Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan,
-            "select apache2.2", "answer Progress", "press Button2", Scan, "popups",
+            "select apache2.2", "answer Progress!", "press Button2", Scan, "popups",
             "registry mysql Start 2", Scan,
-            "registry newsvc Type 16", "registry newsvc Start 3", Scan, "tab 3", "rows ListView5",
-            "registry newsvc delete", Scan, "popups", "rows ListView7", "file Monitoring.log",
+            "registry newsvc Type 16", "registry newsvc Start 3", Scan, "tab 3", "checkrows ListView5",
+            "registry newsvc delete", Scan, "popups", "checkrows ListView7", "file Monitoring.log",
             "popupclick DropDownButton1", "popups", "raise NotifyIcon1 MouseMove", Scan, "popups", "click ToolStripMenuItem86")
         NoFault(Lines)
         Dim Expected As String() = {"Service deleted", "Service added", "Service start type changed", "Service stopped"}
         Assert.Equal(Expected, Events(Shown(Lines, "file Monitoring.log")))
-        Assert.Equal(Expected, Events(Shown(Lines, "rows ListView7")))
+        Assert.Equal(Expected, Events(Shown(Lines, "checkrows ListView7")))
         Dim Log As String() = Shown(Lines, "file Monitoring.log")
         Assert.Contains("Service name: mysql", Log)
         Assert.Contains("Service name: newsvc", Log)
@@ -98,7 +98,7 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal({"Service stopped" & vbTab & "apache2.2" & vbTab & "0" & vbTab & "new"}, Shown(Lines, "popups", 1))
         Assert.Equal({"Service stopped" & vbTab & "apache2.2" & vbTab & "3" & vbTab & "new"}, Shown(Lines, "popups", 2))
         ' The added service joins the watch list, marked: it is not in the main list.
-        Assert.Contains(Shown(Lines, "rows ListView5"), Function(R) R = "ListView5" & vbTab & "xm" & vbTab & vbTab & "newsvc" & vbTab & "newsvc")
+        Assert.Contains(Shown(Lines, "checkrows ListView5"), Function(R) R = "ListView5" & vbTab & "xm" & vbTab & vbTab & "newsvc" & vbTab & "newsvc")
         ' Closing it shows the next one; over the tray icon, the last event in a popup of its own,
         ' in place of the other.
         Assert.Equal({"Service start type changed" & vbTab & "mysql" & vbTab & "2" & vbTab & "new"}, Shown(Lines, "popups", 3))
@@ -112,14 +112,14 @@ Public Class ArchivingAndMonitoringTests
     <Fact>
     Public Sub TheWatchListTakesAndDropsServicesPrunesAndMarksTheGoneOnesAndTheLogIsCleared()
         Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan, "tab 3",
-            "answer GetCurrentListServiceAndDeviceDialog check afd click Button1", "click ToolStripButton21", "rows ListView5",
-            "pick ListView5 afd", "click ToolStripButton22", "rows ListView5",
-            "registry backupagent delete", Scan, "click ToolStripButton5", "rows ListView5",
-            "click ToolStripButton24", "rows ListView5", "click ToolStripMenuItem88", "rows ListView5",
-            "answer Monitoring_RemoveInvalidServiceNameDialog check * click Button1 click Button2", "click ToolStripMenuItem87", "rows ListView5",
-            "rows ListView7", "click ToolStripMenuItem124", "rows ListView7")
+            "answer ListView1+afd|Button1", "click ToolStripButton21", "checkrows ListView5",
+            "pickrow ListView5 afd", "click ToolStripButton22", "checkrows ListView5",
+            "registry backupagent delete", Scan, "click ToolStripButton5", "checkrows ListView5",
+            "click ToolStripButton24", "checkrows ListView5", "click ToolStripMenuItem88", "checkrows ListView5",
+            "answer ListView1+|Button1|=Yes|Button2", "click ToolStripMenuItem87", "checkrows ListView5",
+            "checkrows ListView7", "click ToolStripMenuItem124", "checkrows ListView7")
         NoFault(Lines)
-        Dim Watched = Function(StepNo As Integer) Shown(Lines, "rows ListView5", StepNo).Select(Function(R) R.Split(CChar(vbTab))(1) & R.Split(CChar(vbTab))(4)).ToArray()
+        Dim Watched = Function(StepNo As Integer) Shown(Lines, "checkrows ListView5", StepNo).Select(Function(R) R.Split(CChar(vbTab))(1) & R.Split(CChar(vbTab))(4)).ToArray()
         Dim Sample As String() = {"apache2.2", "backupagent", "mysql", "wuauserv", "seclogon", "lanmanserver", "upnphost", "winmgmt", "lanmanworkstation"}
         Assert.Equal(Sample.Select(Function(N) "x" & N).Concat({"xafd"}).ToArray(), Watched(1))
         Assert.Equal(Sample.Select(Function(N) "x" & N).ToArray(), Watched(2))
@@ -128,8 +128,8 @@ Public Class ArchivingAndMonitoringTests
         Assert.Equal("xbackupagent", Watched(4)(1))
         Assert.Equal("xmbackupagent", Watched(5)(1))
         Assert.Equal(Sample.Where(Function(N) N <> "backupagent").Select(Function(N) "x" & N).ToArray(), Watched(6))
-        Assert.Equal({"Service deleted"}, Events(Shown(Lines, "rows ListView7", 1)))
-        Assert.Empty(Shown(Lines, "rows ListView7", 2))
+        Assert.Equal({"Service deleted"}, Events(Shown(Lines, "checkrows ListView7", 1)))
+        Assert.Empty(Shown(Lines, "checkrows ListView7", 2))
     End Sub
 
     ' ---- The scan's rules ----
@@ -140,8 +140,8 @@ Public Class ArchivingAndMonitoringTests
         ' option): a system service's change is not reported, an other service's is; then other
         ' services unwatched too.
         Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan,
-            "select mysql", "answer Progress", "press Button1", Scan,
-            "select lanmanserver", "answer Progress", "press Button3", Scan,
+            "select mysql", "answer Progress!", "press Button1", Scan,
+            "select lanmanserver", "answer Progress!", "press Button3", Scan,
             "click ToolStripMenuItem35", "registry seclogon Start 2", "registry apache2.2 Start 3", Scan, "file Monitoring.log",
             "click ToolStripMenuItem36", "registry backupagent Start 3", Scan, "file Monitoring.log")
         NoFault(Lines)
@@ -157,7 +157,7 @@ Public Class ArchivingAndMonitoringTests
     Public Sub UnwatchedAndSilencedEntriesMakeNoPopupMonitoringOffMakesNoEventAndTheLogKeepsItsLimit()
         Dim Lines As String() = MainDriver.Run("click ToolStripMenuItem49", Scan,
             "registry apache2.2 Start 3", Scan, "popups",
-            "tab 3", "pick ListView5 mysql", "click ToolStripButton22", "tick ListView5 apache2.2",
+            "tab 3", "pickrow ListView5 mysql", "click ToolStripButton22", "tick ListView5 apache2.2",
             "registry mysql Start 2", "registry apache2.2 Start 4", Scan, "popups", "file Monitoring.log",
             "setfield Monitoring_MaxCountLog 2", "click ToolStripButton1", "registry lanmanserver Start 4", Scan, "file Monitoring.log",
             "click ToolStripMenuItem42", Scan, "file Monitoring.log")
