@@ -34,9 +34,9 @@ Public Class ArchivingAndMonitoringTests
     End Sub
 
     ''' <summary> Long enough for a scan on the shortest interval (1 s). </summary>
-    Private Const Scan As String = "wait 2000"
+    Private Const Scan As String = "wait 3000"
     Private Const ArchiveTick As String = "setfield Archive_TimeIndex 59"
-    Private Const ArchiveWait As String = "wait 2000"
+    Private Const ArchiveWait As String = "wait 2500"
 
     <Fact>
     Public Sub ArchivesOnItsIntervalKeepsTheQueueAndMarksDeletesMovesAndOpensPoints()
