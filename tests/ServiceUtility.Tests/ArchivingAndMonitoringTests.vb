@@ -48,7 +48,7 @@ Public Class ArchivingAndMonitoringTests
             ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, ArchiveTick, ArchiveWait, "checkrows ListView6",
             "pickrow ListView6 0", "click ToolStripButton26", "file Archive",
             "pickrow ListView6 0", "click ToolStripButton30", "file ImagePoints", "file Archive",
-            "pickrow ListView6 1", "raise ListView6 DoubleClick", "current TabControl3", "current ComboBox4", "checkrows ListView6")
+            "pickrow ListView6 1", "raise ListView6 DoubleClick", "current TabControl3", "current ComboBox4")
         NoFault(Lines)
         Dim First As String() = Shown(Lines, "checkrows ListView6", 1)
         Assert.Equal(2, First.Length)
@@ -56,7 +56,7 @@ Public Class ArchivingAndMonitoringTests
         ' Kept from deletion: marked in its row, the button shows it; another row turns it back.
         Dim Marked As String() = Shown(Lines, "checkrows ListView6", 2)
         Assert.Equal({"", "Denied"}, Marked.Select(Function(R) R.Split(CChar(vbTab))(4)).ToArray())
-        Assert.Equal({"item" & vbTab & "ToolStripButton25" & vbTab & "enabled" & vbTab & "unchecked"}.Select(Function(L) L.Substring(5)).ToArray(), Shown(Lines, "item ToolStripButton25", 1))
+        Assert.Equal({"ToolStripButton25" & vbTab & "enabled" & vbTab & "unchecked"}, Shown(Lines, "item ToolStripButton25", 1))
         Assert.Equal({"ToolStripButton25" & vbTab & "enabled" & vbTab & "checked"}, Shown(Lines, "item ToolStripButton25", 2))
         ' Five points made, the marked one and the newest three deletable ones kept.
         Dim Kept As String() = Shown(Lines, "checkrows ListView6", 3)
