@@ -1,5 +1,4 @@
 Imports Microsoft.Win32
-Imports System.Runtime.InteropServices
 Imports System.ServiceProcess
 Imports System.Threading
 Imports braroTo.HelperClasses
@@ -13,12 +12,10 @@ Public Class ServiceTests
         Public ReadOnly Done As New ManualResetEvent(False)
         Public Success As Boolean
         Public Failure As Exception
-        Public LastError As Integer
 
         Public Sub Report(ByVal Sucsess As Boolean, ByVal ex As Exception)
             Success = Sucsess
             Failure = ex
-            LastError = Marshal.GetLastWin32Error()
             Done.Set()
         End Sub
     End Class
@@ -94,6 +91,6 @@ Public Class ServiceTests
     Public Sub RemovingAnUnknownServiceFailsWithNotFound()
         Dim Removed As Outcome = Remove("NoSuchService", "No Such Service")
         Assert.False(Removed.Success)
-        Assert.Equal(1060, Removed.LastError)
+        Assert.Equal(1060, Assert.IsType(Of ComponentModel.Win32Exception)(Removed.Failure).NativeErrorCode)
     End Sub
 End Class
