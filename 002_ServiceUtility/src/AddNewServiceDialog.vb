@@ -80,7 +80,7 @@ Public Class AddNewServiceDialog
             ElseIf FindServiceFromName(TextBox10.Text, False) Then
                 ErrorProvider1.SetError(TextBox10, refMain.Res.GetString("33", Lang_TT))
                 Exit Sub
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(TextBox10.Text, "[^A-Za-z0-9_.-:\ ]") Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(TextBox10.Text, "[^A-Za-z0-9_.\-:\ ]") Then
                 ErrorProvider1.SetError(TextBox10, refMain.Res.GetString("39", Lang_TT))
                 Exit Sub
             Else

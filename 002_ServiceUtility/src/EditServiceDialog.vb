@@ -43,9 +43,10 @@ Public Class EditServiceDialog
         ' The service key name comes from the fourth column of the selected list item, so a row
         ' must be selected before this dialog is built.
         StrongSelectedServiceName = refMain.ListView1.SelectedItems(0).SubItems(3).Text
-        ' The text assignments above raise TextChanged, which enables Button1, so disabling it has
-        ' to come after them.
+        ' The text assignments above raise TextChanged, which enables Button1 and sets the change
+        ' flags, so these are reset after them.
         Me.Button1.Enabled = False
+        Me.ChangeName = False : Me.ChangedPath = False
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If Me.TextBox1.Text = "" Then

@@ -108,7 +108,8 @@ Partial Public Class Main
 #End Region
 
 #Region "ListView Event"
-    Private Sub ListView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseUp
+    ' Also on MouseDown: Mono opens the context menu there, Windows after MouseUp.
+    Private Sub ListView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseUp, ListView1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView1)
         End If

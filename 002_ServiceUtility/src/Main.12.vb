@@ -405,11 +405,10 @@ Partial Public Class Main
 		End With
 	End Sub
 	Private Sub Invoker_SetPtProgressClose()
-		' Safe to call repeatedly: WP is set to Nothing after disposal, so a second call does
-		' nothing.
+		' Safe to call repeatedly: WP is set to Nothing after closing, so a second call does
+		' nothing. Closing ends its ShowDialog; disposed inside it, Mono's modal loop never ends.
 		If WP IsNot Nothing Then
 			WP.Close()
-			WP.Dispose()
 			WP = Nothing
 		End If
 	End Sub

@@ -46,10 +46,11 @@ Friend Module MainDriver
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
                 Window = CType(F, ServiceUtility.Main)
-            ElseIf F.Modal Then
+            ElseIf F.Modal AndAlso Not Answer(F) Then
                 ' Any other question (the close confirmation) is answered Yes and noted; the bug
                 ' report of an unhandled error ends the program.
                 Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text)
+                Message(F)
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
@@ -126,6 +127,58 @@ Friend Module MainDriver
                 For Each Row As ListViewItem In List.SelectedItems
                     Output.WriteLine(String.Join(vbTab, "found", Row.SubItems(3).Text))
                 Next
+            Case "answer"
+                ' "answer <dialog type> <action>;<action>...": the next dialog of that type, in the
+                ' order of the answers given, gets these actions (see Act).
+                Answers.Enqueue(Words(1).Split(New Char() {" "c}, 2))
+            Case "check"
+                ' "check <menu or toolbar item> <True|False>": sets an option as a loaded setting does.
+                Dim Parts As String() = Words(1).Split(" "c)
+                Dim Found As ToolStripItem = Item(Parts(0), Ctl(Of MenuStrip)("MenuStrip1").Items)
+                If Found Is Nothing Then Found = Item(Parts(0), Ctl(Of ToolStrip)("ToolStrip1").Items)
+                If TypeOf Found Is ToolStripMenuItem Then CType(Found, ToolStripMenuItem).Checked = CBool(Parts(1)) Else CType(Found, ToolStripButton).Checked = CBool(Parts(1))
+            Case "set"
+                ' "set <control> <text>": types into a box or picks a list entry of the window.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                Fill(Window.Controls.Find(Parts(0), True)(0), If(Parts.Length > 1, Parts(1), ""))
+            Case "press"
+                CType(Window.Controls.Find(Words(1), True)(0), Button).PerformClick()
+            Case "context"
+                ' "context <item text>": right-clicks the list (its handler builds the menu) and
+                ' clicks the menu item with this text.
+                GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(List, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+                Dim Menu As ContextMenuStrip = List.ContextMenuStrip
+                Output.WriteLine("context" & vbTab & String.Join("|", Menu.Items.Cast(Of ToolStripItem).Where(Function(I) Not TypeOf I Is ToolStripSeparator).Select(Function(I) I.Text & If(I.Enabled, "", "(off)"))))
+                Menu.Items.Cast(Of ToolStripItem).First(Function(I) I.Text.Trim() = Words(1).Trim()).PerformClick()
+            Case "state"
+                ' "state <service name>": the row's status and start type, the buttons, and the key.
+                Dim Row As ListViewItem = List.Items.Cast(Of ListViewItem).FirstOrDefault(Function(R) R.SubItems(3).Text = Words(1))
+                Dim Buttons As String = String.Join(" ", {"Button1", "Button2", "Button3", "Button4"}.Select(Function(B) B & "=" & Ctl(Of Button)(B).Enabled.ToString()))
+                Output.WriteLine(String.Join(vbTab, "state", Words(1), If(Row Is Nothing, "none", Row.SubItems(1).Text & vbTab & Row.SubItems(2).Text), Buttons, "ToolStripButton3=" & Item("ToolStripButton3", Ctl(Of ToolStrip)("ToolStrip1").Items).Enabled.ToString()))
+                Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\" & Words(1))
+                    If Key Is Nothing Then
+                        Output.WriteLine("key" & vbTab & Words(1) & vbTab & "none")
+                    Else
+                        For Each Name As String In Key.GetValueNames()
+                            Dim Value As Object = Key.GetValue(Name)
+                            Output.WriteLine(String.Join(vbTab, "key", Words(1), Name, If(TypeOf Value Is String(), String.Join(",", CType(Value, String())), Convert.ToString(Value))))
+                        Next
+                    End If
+                End Using
+            Case "wait"
+                ' "wait <ms>": lets the window work (and the dialogs be answered) for a while.
+                Dim Until As Date = Now.AddMilliseconds(CInt(Words(1)))
+                Do While Now < Until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+            Case "restorepoints"
+                Dim Points As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "RestorePoints.txt")
+                If File.Exists(Points) Then
+                    For Each Line As String In File.ReadAllLines(Points)
+                        Output.WriteLine("restorepoint" & vbTab & Line)
+                    Next
+                End If
         End Select
     End Sub
 
@@ -170,5 +223,77 @@ Friend Module MainDriver
         For Each D As String In Directory.GetDirectories(From)
             CopyFolder(D, Path.Combine([To], Path.GetFileName(D)))
         Next
+    End Sub
+
+    ''' <summary> The answers of the "answer" steps, in order: dialog type name, actions. </summary>
+    Private ReadOnly Answers As New Queue(Of String())
+    ''' <summary> The dialogs that had an answer, and whether its actions are still running. </summary>
+    Private ReadOnly Answered As New Dictionary(Of Form, Boolean)
+
+    ''' <summary>
+    ''' Gives a dialog the next answer of the "answer" steps when that answer names its type; a
+    ''' dialog that had one waits for the next. The progress windows close by themselves. False
+    ''' leaves the dialog to the default answer.
+    ''' </summary>
+    Private Function Answer(ByVal F As Form) As Boolean
+        If TypeOf F Is ServiceUtility.Progress OrElse TypeOf F Is ServiceUtility.WaitProgress Then Return True
+        If Answered.ContainsKey(F) AndAlso Answered(F) Then Return True
+        If Answers.Count = 0 OrElse Answers.Peek()(0) <> F.GetType().Name Then Return Answered.ContainsKey(F)
+        Dim Actions As String() = Answers.Dequeue()(1).Split(";"c)
+        Answered(F) = True
+        Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text)
+        Message(F)
+        F.BeginInvoke(New MethodInvoker(Sub()
+                                            For Each A As String In Actions
+                                                Act(F, A)
+                                            Next
+                                            Answered(F) = False
+                                        End Sub))
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' One action on a dialog: "name=text" fills a box or picks a list entry, "click:name" clicks a
+    ''' button (and notes the errors the dialog then shows), "result:OK" closes it with that
+    ''' result, "file:path" picks the file in a file dialog.
+    ''' </summary>
+    Private Sub Act(ByVal F As Form, ByVal Action As String)
+        If Action.StartsWith("click:") Then
+            CType(F.Controls.Find(Action.Substring(6), True)(0), Button).PerformClick()
+            Dim Errors As PropertyInfo = F.GetType().GetProperty("ErrorProvider1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+            If Errors Is Nothing OrElse F.IsDisposed Then Exit Sub
+            For Each C As Control In All(F).Where(Function(X) TypeOf X Is TextBoxBase OrElse TypeOf X Is Button).ToArray()
+                Dim Text As String = CType(Errors.GetValue(F), ErrorProvider).GetError(C)
+                If Text <> "" Then Output.WriteLine(String.Join(vbTab, "refused", C.Name, Text))
+            Next
+        ElseIf Action.StartsWith("result:") Then
+            F.DialogResult = CType([Enum].Parse(GetType(DialogResult), Action.Substring(7)), DialogResult)
+        ElseIf Action.StartsWith("file:") Then
+            Dim Owner As FileDialog = CType(F.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), FileDialog)
+            ' Types the path into the file name box and clicks Save/Open.
+            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner), ComboBox).Text = Action.Substring(5)
+            CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner), Button).PerformClick()
+        ElseIf Action.Contains("=") Then
+            Fill(F.Controls.Find(Action.Substring(0, Action.IndexOf("="c)), True)(0), Action.Substring(Action.IndexOf("="c) + 1))
+        End If
+    End Sub
+
+    Private Function All(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(C) {C}.Concat(All(C)))
+    End Function
+
+    ''' <summary> Types the text into a box, or picks the list entry with that text. </summary>
+    Private Sub Fill(ByVal C As Control, ByVal Text As String)
+        If TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList Then
+            CType(C, ComboBox).SelectedIndex = CType(C, ComboBox).FindStringExact(Text)
+        Else
+            C.Text = Text
+        End If
+    End Sub
+
+    ''' <summary> Notes the text of a message box. </summary>
+    Private Sub Message(ByVal F As Form)
+        Dim Text As FieldInfo = F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If Text IsNot Nothing Then Output.WriteLine("message" & vbTab & Convert.ToString(Text.GetValue(F)).Replace(vbCrLf, " ").Replace(vbLf, " "))
     End Sub
 End Module

@@ -49,6 +49,9 @@ Namespace System.ServiceProcess
         ''' </summary>
         Public Overrides Sub Install(ByVal stateSaver As IDictionary)
             MyBase.Install(stateSaver)
+            ' Windows ends the list at the first empty name, and writes each by its service name
+            ' (a display name is looked up), before the new key is opened.
+            Dim Depends As String() = ServicesDependedOn.TakeWhile(Function(D) D <> "").Select(AddressOf ServiceNameOf).ToArray()
             Using Services As RegistryKey = Registry.LocalMachine.CreateSubKey(ServiceController.ServicesKey)
                 If Services.OpenSubKey(ServiceName) IsNot Nothing Then
                     ServiceController.SetLastError(1073)
@@ -62,8 +65,6 @@ Namespace System.ServiceProcess
                     Key.SetValue("ImagePath", """" & Context.Parameters("assemblypath") & """", RegistryValueKind.ExpandString)
                     Key.SetValue("DisplayName", DisplayName)
                     If Description <> "" Then Key.SetValue("Description", Description)
-                    ' Windows ends the list at the first empty name.
-                    Dim Depends As String() = ServicesDependedOn.TakeWhile(Function(D) D <> "").ToArray()
                     If Depends.Length > 0 Then Key.SetValue("DependOnService", Depends, RegistryValueKind.MultiString)
                     For Each Sibling As Installer In Parent.Installers
                         If TypeOf Sibling Is ServiceProcessInstaller Then Key.SetValue("ObjectName", Convert.ToString(DirectCast(Sibling, ServiceProcessInstaller).ObjectName))
@@ -89,6 +90,14 @@ Namespace System.ServiceProcess
             End Using
             Delete()
         End Sub
+
+        Private Shared Function ServiceNameOf(ByVal Name As String) As String
+            Try
+                Return New ServiceController(Name).ServiceName
+            Catch ex As InvalidOperationException
+                Return Name
+            End Try
+        End Function
 
         Private Sub Delete()
             Using Services As RegistryKey = Registry.LocalMachine.OpenSubKey(ServiceController.ServicesKey, True)
