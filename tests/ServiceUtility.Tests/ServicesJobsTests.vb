@@ -32,6 +32,11 @@ Public Class ServicesJobsTests
         Return If(Fields(2) = "none", "none", Fields(2) & " " & Fields(3))
     End Function
 
+    ''' <summary> The texts of the message boxes shown in these lines. </summary>
+    Private Shared Function Messages(ByVal Lines As String()) As String()
+        Return Lines.Where(Function(L) L.StartsWith("dialog" & vbTab & "MessageBoxForm" & vbTab)).Select(Function(L) L.Split(CChar(vbTab))(3)).ToArray()
+    End Function
+
     Private Shared Sub NoFault(ByVal Lines As String())
         Assert.DoesNotContain(Lines, Function(L) L.StartsWith("error") OrElse L.Contains("BugDialog"))
         Assert.Equal("closed", Lines.Last())
@@ -76,10 +81,10 @@ Public Class ServicesJobsTests
         Assert.EndsWith("ToolStripButton3=False", After(Lines, 2).Single(Function(L) L.StartsWith("state")))
         Assert.EndsWith("ToolStripButton3=True", After(Lines, 6).Single(Function(L) L.StartsWith("state")))
         Assert.Equal(
-            {"message" & vbTab & "Do you really want to delete the selected service?",
-             "message" & vbTab & "Other services depend on the selected item (Service). Delete it anyway?",
-             "message" & vbTab & "The Service has been deleted: MySQL"},
-            Lines.Where(Function(L) L.StartsWith("message") AndAlso Not L.Contains("Exit")).ToArray())
+            {"Do you really want to delete the selected service?",
+             "Other services depend on the selected item (Service). Delete it anyway?",
+             "The Service has been deleted: MySQL"},
+            Messages(Lines).Where(Function(M) Not M.StartsWith("Exit ")).ToArray())
         Assert.Equal("none", Row(After(Lines, 11), "mysql"))
         Assert.Contains("key" & vbTab & "mysql" & vbTab & "none", After(Lines, 11))
         Dim Points As String() = Lines.Where(Function(L) L.StartsWith("restorepoint" & vbTab)).ToArray()
@@ -100,13 +105,13 @@ Public Class ServicesJobsTests
         Assert.Contains("refused" & vbTab & "Button3" & vbTab & "ServiceUtility itself cannot be used as a service.", After(Lines, 4))
         ' The running service is stopped (after the questions, answered Yes) before its path changes.
         Assert.Equal(
-            {"message" & vbTab & "The display name has changed. ServiceUtility compares image points by display name, so older image points will not match this service. Continue?",
-             "message" & vbTab & "The service must be stopped before its file path can be changed. Stop it now?"},
-            After(Lines, 4).Where(Function(L) L.StartsWith("message")).ToArray())
+            {"The display name has changed. ServiceUtility compares image points by display name, so older image points will not match this service. Continue?",
+             "The service must be stopped before its file path can be changed. Stop it now?"},
+            Messages(After(Lines, 4)))
         Assert.Equal("Stopped Automatic", Row(After(Lines, 5), "apache2.2"))
         Assert.Equal({"Intranet Web", SomeProgram, "Serves the intranet pages."}, {"DisplayName", "ImagePath", "Description"}.Select(Function(N) Value(After(Lines, 5), "apache2.2", N)).ToArray())
         ' Only the description changes: no question, the started service keeps running.
-        Assert.DoesNotContain(After(Lines, 8), Function(L) L.StartsWith("message"))
+        Assert.Empty(Messages(After(Lines, 8)))
         Assert.Equal("Running Automatic", Row(After(Lines, 9), "apache2.2"))
         Assert.Equal("Serves the intranet.", Value(After(Lines, 9), "apache2.2", "Description"))
     End Sub
@@ -126,7 +131,7 @@ Public Class ServicesJobsTests
         Assert.Equal(
             {"refused" & vbTab & "TextBox10" & vbTab & "This field must not be empty.",
              "refused" & vbTab & "TextBox10" & vbTab & "Only Latin letters, digits, spaces, dots, hyphens, colons and underscores are allowed."}, Refused)
-        Assert.Contains("message" & vbTab & "The service Web Front has been created.", After(Lines, 7))
+        Assert.Contains("The service Web Front has been created.", Messages(After(Lines, 7)))
         Assert.Equal("Stopped Manual", Row(After(Lines, 8), "webfront"))
         Assert.Equal("mysql,lanmanworkstation", Value(After(Lines, 8), "webfront", "DependOnService"))
         Assert.Equal({"Web Front", """" & SomeProgram & """", "Serves the pages.", "3"}, {"DisplayName", "ImagePath", "Description", "Start"}.Select(Function(N) Value(After(Lines, 8), "webfront", N)).ToArray())
