@@ -147,10 +147,13 @@ Friend Module MainDriver
             Case "press"
                 CType(Window.Controls.Find(Words(1), True)(0), Button).PerformClick()
             Case "context"
-                ' "context <item text>": right-clicks the list (its handler builds the menu) and
-                ' clicks the menu item with this text.
-                GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(List, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+                ' "context <item text>": right-clicks the list and clicks the menu item with this
+                ' text. Mono opens the list's menu on the button's press, before its release.
+                Dim Press As New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)
+                GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(List, New Object() {Press})
                 Dim Menu As ContextMenuStrip = List.ContextMenuStrip
+                GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(List, New Object() {Press})
+                If Menu Is Nothing Then Output.WriteLine("context" & vbTab & "none") : Exit Select
                 Output.WriteLine("context" & vbTab & String.Join("|", Menu.Items.Cast(Of ToolStripItem).Where(Function(I) Not TypeOf I Is ToolStripSeparator).Select(Function(I) I.Text & If(I.Enabled, "", "(off)"))))
                 Menu.Items.Cast(Of ToolStripItem).First(Function(I) I.Text.Trim() = Words(1).Trim()).PerformClick()
             Case "state"
