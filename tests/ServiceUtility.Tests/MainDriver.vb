@@ -134,14 +134,8 @@ Friend Module MainDriver
                 ' "answer <dialog type> <action>;<action>...": the next dialog of that type, in the
                 ' order of the answers given, gets these actions (see Act).
                 Answers.Enqueue(Words(1).Split(New Char() {" "c}, 2))
-            Case "check"
-                ' "check <menu or toolbar item> <True|False>": sets an option as a loaded setting does.
-                Dim Parts As String() = Words(1).Split(" "c)
-                Dim Found As ToolStripItem = Item(Parts(0), Ctl(Of MenuStrip)("MenuStrip1").Items)
-                If Found Is Nothing Then Found = Item(Parts(0), Ctl(Of ToolStrip)("ToolStrip1").Items)
-                If TypeOf Found Is ToolStripMenuItem Then CType(Found, ToolStripMenuItem).Checked = CBool(Parts(1)) Else CType(Found, ToolStripButton).Checked = CBool(Parts(1))
-            Case "set"
-                ' "set <control> <text>": types into a box or picks a list entry of the window.
+            Case "pick"
+                ' "pick <list> <entry>": picks the entry with this text in a list of the window.
                 Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
                 Fill(Window.Controls.Find(Parts(0), True)(0), If(Parts.Length > 1, Parts(1), ""))
             Case "press"

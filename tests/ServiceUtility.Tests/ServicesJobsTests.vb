@@ -45,7 +45,7 @@ Public Class ServicesJobsTests
     <Fact>
     Public Sub StartTypeWritesStartAndRebuildsTheList()
         ' Services offer Automatic/Manual/Disabled (Start 2-4); drivers offer all five values.
-        Dim Lines As String() = MainDriver.Run("select mysql", "set ComboBox1 Automatic", "state mysql", "select fdc", "set ComboBox1 Disabled", "state fdc")
+        Dim Lines As String() = MainDriver.Run("select mysql", "pick ComboBox1 Automatic", "state mysql", "select fdc", "pick ComboBox1 Disabled", "state fdc")
         NoFault(Lines)
         Assert.Equal("2", Value(Lines, "mysql", "Start"))
         Assert.Equal("Stopped Automatic", Row(Lines, "mysql"))
@@ -56,7 +56,7 @@ Public Class ServicesJobsTests
     <Fact>
     Public Sub StartPauseContinueAndStopDriveTheServiceAndAskBeforeStoppingDependents()
         Dim Lines As String() = MainDriver.Run(
-            "select seclogon", "set TextBox9 -verbose", "press Button1", "state seclogon", "press Button3", "state seclogon", "press Button4", "state seclogon",
+            "select seclogon", "type TextBox9 -verbose", "press Button1", "state seclogon", "press Button3", "state seclogon", "press Button4", "state seclogon",
             "select srv", "answer StopOtherServiceDialog result:Cancel", "press Button2", "state srv", "state lanmanserver",
             "answer StopOtherServiceDialog result:OK", "press Button2", "state srv", "state lanmanserver")
         NoFault(Lines)
@@ -75,7 +75,7 @@ Public Class ServicesJobsTests
     Public Sub DeleteMakesARestorePointRemovesTheKeyAndRebuildsTheList()
         ' Restore points are on by default. System services are deletable only when the option allows.
         Dim Lines As String() = MainDriver.Run(
-            "select seclogon", "state seclogon", "check ToolStripMenuItem18 True", "select mysql", "select seclogon", "state seclogon",
+            "select seclogon", "state seclogon", "click ToolStripMenuItem18", "select mysql", "select seclogon", "state seclogon",
             "select mysql", "answer SystemRestoreDescriptionDialog TextBox1=Before removing MySQL;result:OK", "context Delete", "wait 1500", "state mysql", "restorepoints")
         NoFault(Lines)
         Assert.EndsWith("ToolStripButton3=False", After(Lines, 2).Single(Function(L) L.StartsWith("state")))
