@@ -25,6 +25,9 @@ Friend Module MainDriver
 
     <STAThread()>
     Sub Main(ByVal Args As String())
+        ' A run that gives the program a command line of its own hands the output file and the
+        ' steps over in the environment.
+        If Environment.GetEnvironmentVariable("MAINDRIVER_STEPS") IsNot Nothing Then Args = Environment.GetEnvironmentVariable("MAINDRIVER_STEPS").Split(CChar(vbLf))
         ' "-start" before the output file is the program's own switch: it starts hidden in the tray.
         Hidden = Args(0) = "-start"
         If Hidden Then Args = Args.Skip(1).ToArray()
@@ -43,6 +46,7 @@ Friend Module MainDriver
     End Sub
 
     Private Sub Play(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Top As Form = Nothing
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf F Is ServiceUtility.LicenseDialog Then
                 AnswerLicenseDialog(F)
@@ -50,13 +54,18 @@ Friend Module MainDriver
                 F.DialogResult = If(Closing, DialogResult.Cancel, DialogResult.Ignore)
             ElseIf TypeOf F Is ServiceUtility.Main Then
                 Window = CType(F, ServiceUtility.Main)
-            ElseIf F.Modal AndAlso Not Answer(F) Then
+            ElseIf F.Modal AndAlso Answers.Count > 0 Then
+                ' Answers given by an "answer" step go to the newest dialog, one each tick.
+                Top = F
+            ElseIf F.Modal Then
                 ' Any other question (the close confirmation) is answered Yes and noted; the bug
                 ' report of an unhandled error ends the program.
                 Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text & MessageText(F))
                 F.DialogResult = If(F.GetType().Name = "BugDialogPopup", DialogResult.Abort, DialogResult.Yes)
             End If
         Next
+        ' "Type!" leaves a dialog of that type to close by itself.
+        If Top IsNot Nothing AndAlso Answers.Peek() <> Top.GetType().Name & "!" Then Answer(Top, Answers.Dequeue())
         If Busy OrElse Window Is Nothing OrElse Not (Window.Visible OrElse Hidden) OrElse Not CBool(Field("AllowRefresh")) Then Exit Sub
         Busy = True
         ' The steps run once this tick is over, so that the dialogs they open get their answers.
@@ -131,15 +140,40 @@ Friend Module MainDriver
                     Output.WriteLine(String.Join(vbTab, "found", Row.SubItems(3).Text))
                 Next
             Case "answer"
-                ' "answer <dialog type> <action>;<action>...": the next dialog of that type, in the
-                ' order of the answers given, gets these actions (see Act).
-                Answers.Enqueue(Words(1).Split(New Char() {" "c}, 2))
+                ' The next dialogs get these answers, separated by "|", one each tick (see Answer).
+                For Each A As String In Words(1).Split("|"c)
+                    Answers.Enqueue(A)
+                Next
+            Case "rows"
+                ' Every row of a list, each cell marked as the comparison colours it (see Cell).
+                For Each Row As ListViewItem In Ctl(Of ListView)(Words(1)).Items
+                    Output.WriteLine("rows" & vbTab & Words(1) & vbTab & String.Join(vbTab, Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(C, I) Cell(Row, C, I))))
+                Next
             Case "pick"
-                ' "pick <list> <entry>": picks the entry with this text in a list of the window.
+                ' "pick ComboBox3 name": the entry of a list (of image points) with that text.
                 Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
-                Fill(Window.Controls.Find(Parts(0), True)(0), If(Parts.Length > 1, Parts(1), ""))
-            Case "press"
-                CType(Window.Controls.Find(Words(1), True)(0), Button).PerformClick()
+                Dim Box As Object = Ctl(Of ComboBox)(Parts(0))
+                For I As Integer = 0 To Box.Items.Count - 1
+                    Dim Entry As Object = Box.Items.Item(I)
+                    If If(TypeOf Entry Is String, Entry, Entry.Text).ToString().TrimStart(ChrW(9658), " "c) = Parts(1) Then Box.SelectedIndex = I
+                Next
+            Case "texts"
+                ' The text of each named control, or of the status bar.
+                For Each Name As String In Words(1).Split(" "c)
+                    If Name = "status" Then
+                        Output.WriteLine("text" & vbTab & Name & vbTab & String.Join(" | ", Ctl(Of StatusStrip)("StatusStrip1").Items.Cast(Of ToolStripItem).Select(Function(L) L.Text)))
+                    Else
+                        Output.WriteLine("text" & vbTab & Name & vbTab & Ctl(Of Control)(Name).Text.Replace(vbCrLf, " ").Replace(vbLf, " "))
+                    End If
+                Next
+            Case "tab"
+                Ctl(Of TabControl)("TabControl3").SelectedIndex = CInt(Words(1))
+            Case "mark"
+                ' "mark ListView4 name ...": selects the rows of those service names (column 3).
+                Dim Names As String() = Words(1).Split(" "c)
+                For Each Row As ListViewItem In Ctl(Of ListView)(Names(0)).Items
+                    Row.Selected = Names.Skip(1).Contains(Row.SubItems(3).Text)
+                Next
             Case "context"
                 ' "context <item text>": right-clicks the list and clicks the menu item with this
                 ' text. Mono opens the list's menu on the button's press, before its release.
@@ -166,12 +200,62 @@ Friend Module MainDriver
                     End If
                 End Using
             Case "wait"
-                ' "wait <ms>": lets the window work (and the dialogs be answered) for a while.
+                ' Lets the window work (timers, e.g. a recovery) for the given milliseconds.
                 Dim Until As Date = Now.AddMilliseconds(CInt(Words(1)))
                 Do While Now < Until
                     Application.DoEvents()
                     Threading.Thread.Sleep(20)
                 Loop
+            Case "reg"
+                ' "reg name value": a value of a service's key, "reg name value data" sets it (as text),
+                ' "reg name" deletes the key.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 3)
+                Using Services As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services", True)
+                    If Parts.Length = 1 Then
+                        Services.DeleteSubKeyTree(Parts(0))
+                    ElseIf Parts.Length = 3 Then
+                        Using Key As Microsoft.Win32.RegistryKey = Services.OpenSubKey(Parts(0), True)
+                            Key.SetValue(Parts(1), Parts(2))
+                        End Using
+                    Else
+                        Using Key As Microsoft.Win32.RegistryKey = Services.OpenSubKey(Parts(0))
+                            Output.WriteLine(String.Join(vbTab, "reg", Parts(0), Parts(1), Key.GetValue(Parts(1))))
+                        End Using
+                    End If
+                End Using
+            Case "files"
+                ' The files of folders of the program's folder (or others), with their headers.
+                For Each Folder As String In Words(1).Split(" "c)
+                    For Each F As String In Directory.GetFiles(Path.Combine(Application.StartupPath, Folder)).OrderBy(Function(N) N, StringComparer.Ordinal)
+                        Dim Meta As Object = GetType(ServiceUtility.Main).GetMethod("GetSpecMetadataFromFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Window, {F})
+                        Output.WriteLine(String.Join(vbTab, "file", Folder, Path.GetFileName(F), Meta.Description, CInt(Meta.Type), Meta.AllowDelete))
+                    Next
+                Next
+            Case "copy"
+                ' "copy from to": a file from the program's folder to another place.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                File.Copy(Path.Combine(Application.StartupPath, Parts(0)), Parts(1), True)
+            Case "selected"
+                For Each Row As ListViewItem In Ctl(Of ListView)(Words(1)).SelectedItems
+                    Output.WriteLine(String.Join(vbTab, "selected", Words(1), Row.SubItems(3).Text))
+                Next
+            Case "items"
+                ' The entries of a list of image points: text, path, and which is selected.
+                Dim Box As Object = Ctl(Of ComboBox)(Words(1))
+                For I As Integer = 0 To Box.Items.Count - 1
+                    Output.WriteLine(String.Join(vbTab, "item", Words(1), Box.Items.Item(I).Text, Box.Items.Item(I).Tag, If(Box.SelectedIndex = I, "selected", "")))
+                Next
+            Case "press"
+                Ctl(Of Button)(Words(1)).PerformClick()
+            Case "edit"
+                ' "edit TextBox7 text": the description box's Edit command, new text, focus away.
+                Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
+                Dim Box As Object = Ctl(Of TextBox)(Parts(0))
+                Box.Focus()
+                Box.MenuItems(9).PerformClick()
+                Box.Text = Parts(1)
+                Ctl(Of Control)("ComboBox4").Focus()
+                Application.DoEvents()
             Case "restorepoints"
                 Dim Points As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "RestorePoints.txt")
                 If File.Exists(Points) Then
@@ -241,13 +325,19 @@ Friend Module MainDriver
         Next
         For Each RunSteps As List(Of String) In Runs
             If RunSteps IsNot Runs(0) Then Lines.Add("restart")
-            Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe")}.Concat(RunSteps.Take(If(RunSteps.FirstOrDefault() = "-start", 1, 0))).Concat({OutputFile}).Concat(RunSteps.SkipWhile(Function(S) S = "-start")).Select(Function(A) """" & A & """")))
+            Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(Dir, "ServiceUtility.Tests.exe")}.Concat(RunSteps.Take(If(RunSteps.FirstOrDefault() = "-start", 1, 0))).Concat({OutputFile}).Concat(RunSteps.SkipWhile(Function(S) S = "-start")).Select(Function(A) """" & A.Replace("""", "\""") & """")))
             Info.UseShellExecute = False
+            If ProgramArguments IsNot Nothing Then
+                Info.Arguments = Path.Combine(Dir, "ServiceUtility.Tests.exe") & " " & ProgramArguments
+                Info.EnvironmentVariables("MAINDRIVER_STEPS") = String.Join(vbLf, {OutputFile}.Concat(RunSteps))
+            End If
             Info.WorkingDirectory = Dir
             Info.EnvironmentVariables("MONO_IOMAP") = "all"
             Info.EnvironmentVariables("MONO_REGISTRY_PATH") = RegistryDir
-            ' HKEY_CURRENT_USER lives under $HOME/.mono/registry: a scratch one per run.
+            ' HKEY_CURRENT_USER lives under $HOME/.mono/registry: a scratch one per run, with the
+            ' Desktop folder where Mono's file dialogs start.
             Info.EnvironmentVariables("HOME") = RegistryDir
+            Directory.CreateDirectory(Path.Combine(RegistryDir, "Desktop"))
             Using P As Process = Process.Start(Info)
                 If Not P.WaitForExit(60000) Then P.Kill() : P.WaitForExit()
                 LastExitCode = P.ExitCode
@@ -260,9 +350,9 @@ Friend Module MainDriver
         Return Lines.ToArray()
     End Function
 
-    ''' <summary> The Config.xml that the last run saved, and how its process ended. </summary>
-    Friend LastConfig As String
-    Friend LastExitCode As Integer
+    ''' <summary> The Config.xml that the last run saved, and how its process ended (per test thread: test classes run in parallel). </summary>
+    <ThreadStatic> Friend LastConfig As String
+    <ThreadStatic> Friend LastExitCode As Integer
 
     Private LicenseKey As String
 
@@ -307,68 +397,75 @@ Friend Module MainDriver
         Next
     End Sub
 
-    ''' <summary> The answers of the "answer" steps, in order: dialog type name, actions. </summary>
-    Private ReadOnly Answers As New Queue(Of String())
-    ''' <summary> The dialogs that had an answer, and whether its actions are still running. </summary>
-    Private ReadOnly Answered As New Dictionary(Of Form, Boolean)
+    ''' <summary> Answers waiting for the next dialogs, and a command line for the program's next run. </summary>
+    Private ReadOnly Answers As New Queue(Of String)
+    <ThreadStatic> Private ProgramArguments As String
 
-    ''' <summary>
-    ''' Gives a dialog the next answer of the "answer" steps when that answer names its type; a
-    ''' dialog that had one waits for the next. The progress windows close by themselves. False
-    ''' leaves the dialog to the default answer.
-    ''' </summary>
-    Private Function Answer(ByVal F As Form) As Boolean
-        If TypeOf F Is ServiceUtility.Progress OrElse TypeOf F Is ServiceUtility.WaitProgress Then Return True
-        If Answered.ContainsKey(F) AndAlso Answered(F) Then Return True
-        If Answers.Count = 0 OrElse Answers.Peek()(0) <> F.GetType().Name Then Return Answered.ContainsKey(F)
-        Dim Actions As String() = Answers.Dequeue()(1).Split(";"c)
-        Answered(F) = True
-        Output.WriteLine("dialog" & vbTab & F.GetType().Name & vbTab & F.Text & MessageText(F))
-        F.BeginInvoke(New MethodInvoker(Sub()
-                                            For Each A As String In Actions
-                                                Act(F, A)
-                                            Next
-                                            Answered(F) = False
-                                        End Sub))
-        Return True
+    ''' <summary> Runs the program with a command line of its own (e.g. "-ip path"); otherwise as Run. </summary>
+    Friend Function RunWithArguments(ByVal Arguments As String, ByVal ParamArray StepList As String()) As String()
+        ProgramArguments = Arguments
+        Try
+            Return Run(StepList)
+        Finally
+            ProgramArguments = Nothing
+        End Try
     End Function
 
     ''' <summary>
-    ''' One action on a dialog: "name=text" fills a box or picks a list entry, "click:name" clicks a
-    ''' button (and notes the errors the dialog then shows), "result:OK" closes it with that
-    ''' result, "file:path" picks the file in a file dialog.
+    ''' One answer to a dialog ("Type!" waits until a dialog of that type has closed by itself, and
+    ''' then goes to the next one as no answer; "." lets a tick pass): "Name=text" focuses the control and sets its text, "List+text" checks
+    ''' and "List#text" selects the list rows with a cell that contains text, "?Name" writes whether
+    ''' the control is enabled, "*Name" writes the error shown beside it, "=Result" closes with that result, and a bare name clicks that
+    ''' button. A control is found by name, by its text without "&amp;", or by its type's name;
+    ''' "Key@2" is the second such control.
     ''' </summary>
-    Private Sub Act(ByVal F As Form, ByVal Action As String)
-        If Action.StartsWith("click:") Then
-            CType(F.Controls.Find(Action.Substring(6), True)(0), Button).PerformClick()
-            Dim Errors As PropertyInfo = F.GetType().GetProperty("ErrorProvider1", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-            If Errors Is Nothing OrElse F.IsDisposed Then Exit Sub
-            For Each C As Control In All(F).Where(Function(X) TypeOf X Is TextBoxBase OrElse TypeOf X Is Button).ToArray()
-                Dim Text As String = CType(Errors.GetValue(F), ErrorProvider).GetError(C)
-                If Text <> "" Then Output.WriteLine(String.Join(vbTab, "refused", C.Name, Text))
+    Private Sub Answer(ByVal F As Form, ByVal A As String)
+        Output.WriteLine("answer" & vbTab & F.GetType().Name & vbTab & A & MessageText(F))
+        Dim Index As Integer = A.IndexOfAny(New Char() {"="c, "+"c, "#"c})
+        If A.EndsWith("!") OrElse A = "." Then
+        ElseIf A.StartsWith("=") Then
+            F.DialogResult = CType([Enum].Parse(GetType(DialogResult), A.Substring(1)), DialogResult)
+        ElseIf A.StartsWith("?") Then
+            Output.WriteLine(String.Join(vbTab, "enabled", A.Substring(1), Find(F, A.Substring(1)).Enabled))
+        ElseIf A.StartsWith("*") Then
+            ' "*Name": the error the dialog's ErrorProvider1 shows beside that control.
+            Dim Errors As ErrorProvider = CType(F.GetType().GetProperty("ErrorProvider1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), ErrorProvider)
+            Output.WriteLine(String.Join(vbTab, "refused", A.Substring(1), Errors.GetError(Find(F, A.Substring(1)))))
+        ElseIf Index > 0 AndAlso A(Index) = "="c Then
+            Dim C As Control = Find(F, A.Substring(0, Index))
+            C.Focus()
+            C.Text = A.Substring(Index + 1)
+        ElseIf Index > 0 Then
+            For Each Row As ListViewItem In CType(Find(F, A.Substring(0, Index)), ListView).Items
+                Dim Hit As Boolean = Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(C) C.Text.Contains(A.Substring(Index + 1)))
+                If A(Index) = "+"c Then Row.Checked = Row.Checked OrElse Hit Else Row.Selected = Hit
             Next
-        ElseIf Action.StartsWith("result:") Then
-            F.DialogResult = CType([Enum].Parse(GetType(DialogResult), Action.Substring(7)), DialogResult)
-        ElseIf Action.StartsWith("file:") Then
-            Dim Owner As FileDialog = CType(F.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), FileDialog)
-            ' Types the path into the file name box and clicks Save/Open.
-            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner), ComboBox).Text = Action.Substring(5)
-            CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner), Button).PerformClick()
-        ElseIf Action.Contains("=") Then
-            Fill(F.Controls.Find(Action.Substring(0, Action.IndexOf("="c)), True)(0), Action.Substring(Action.IndexOf("="c) + 1))
+        Else
+            ' The click runs after this tick, so that a dialog it opens gets its answers.
+            Dim B As Button = CType(Find(F, A), Button)
+            B.Focus()
+            F.BeginInvoke(New MethodInvoker(AddressOf B.PerformClick))
         End If
     End Sub
+
+    Private Function Find(ByVal Parent As Control, ByVal Key As String) As Control
+        Dim Parts As String() = Key.Split("@"c)
+        Return All(Parent).Where(Function(C) C.Name = Parts(0) OrElse C.Text.Replace("&", "") = Parts(0) OrElse C.GetType().Name = Parts(0)).ElementAt(If(Parts.Length > 1, CInt(Parts(1)) - 1, 0))
+    End Function
 
     Private Function All(ByVal Parent As Control) As IEnumerable(Of Control)
         Return Parent.Controls.Cast(Of Control).SelectMany(Function(C) {C}.Concat(All(C)))
     End Function
 
-    ''' <summary> Types the text into a box, or picks the list entry with that text. </summary>
-    Private Sub Fill(ByVal C As Control, ByVal Text As String)
-        If TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList Then
-            CType(C, ComboBox).SelectedIndex = CType(C, ComboBox).FindStringExact(Text)
-        Else
-            C.Text = Text
-        End If
-    End Sub
+    ''' <summary>
+    ''' A list cell's text, marked "~" where the comparison colours it changed, and the first cell
+    ''' "+" where the service is new and "-" where it was deleted since.
+    ''' </summary>
+    Private Function Cell(ByVal Row As ListViewItem, ByVal C As ListViewItem.ListViewSubItem, ByVal I As Integer) As String
+        If Row.UseItemStyleForSubItems Then Return C.Text
+        If C.BackColor = CType(Field("Color_ChangeItem"), Color) Then Return "~" & C.Text
+        If I = 0 AndAlso C.BackColor = CType(Field("Color_NewService"), Color) Then Return "+" & C.Text
+        If I = 0 AndAlso Row.BackColor = CType(Field("Color_DeleteService"), Color) Then Return "-" & C.Text
+        Return C.Text
+    End Function
 End Module

@@ -32,9 +32,9 @@ Public Class ServicesJobsTests
         Return If(Fields(2) = "none", "none", Fields(2) & " " & Fields(3))
     End Function
 
-    ''' <summary> The texts of the message boxes shown in these lines. </summary>
+    ''' <summary> The texts of the message boxes shown in these lines (each once: a box may take several answers). </summary>
     Private Shared Function Messages(ByVal Lines As String()) As String()
-        Return Lines.Where(Function(L) L.StartsWith("dialog" & vbTab & "MessageBoxForm" & vbTab)).Select(Function(L) L.Split(CChar(vbTab))(3)).ToArray()
+        Return Lines.Where(Function(L) L.StartsWith("dialog" & vbTab & "MessageBoxForm" & vbTab) OrElse L.StartsWith("answer" & vbTab & "MessageBoxForm" & vbTab)).Select(Function(L) L.Split(CChar(vbTab))(3)).Distinct().ToArray()
     End Function
 
     Private Shared Sub NoFault(ByVal Lines As String())
@@ -56,19 +56,20 @@ Public Class ServicesJobsTests
     <Fact>
     Public Sub StartPauseContinueAndStopDriveTheServiceAndAskBeforeStoppingDependents()
         Dim Lines As String() = MainDriver.Run(
-            "select seclogon", "type TextBox9 -verbose", "press Button1", "state seclogon", "press Button3", "state seclogon", "press Button4", "state seclogon",
-            "select srv", "answer StopOtherServiceDialog result:Cancel", "press Button2", "state srv", "state lanmanserver",
-            "answer StopOtherServiceDialog result:OK", "press Button2", "state srv", "state lanmanserver")
+            "select seclogon", "type TextBox9 -verbose", "answer Progress!", "press Button1", "state seclogon", "answer Progress!", "press Button3", "state seclogon",
+            "answer Progress!", "press Button4", "state seclogon",
+            "select srv", "answer =Cancel", "press Button2", "state srv", "state lanmanserver",
+            "answer =OK|Progress!", "press Button2", "state srv", "state lanmanserver")
         NoFault(Lines)
-        Assert.Equal("Running Manual", Row(After(Lines, 4), "seclogon"))
-        Assert.Equal("Paused Manual", Row(After(Lines, 6), "seclogon"))
-        Assert.Equal("Running Manual", Row(After(Lines, 8), "seclogon"))
+        Assert.Equal("Running Manual", Row(After(Lines, 5), "seclogon"))
+        Assert.Equal("Paused Manual", Row(After(Lines, 8), "seclogon"))
+        Assert.Equal("Running Manual", Row(After(Lines, 11), "seclogon"))
         ' The Server service depends on the Srv driver: No leaves both running, OK stops both.
-        Assert.Contains("dialog" & vbTab & "StopOtherServiceDialog" & vbTab & "ServiceUtility", After(Lines, 11))
-        Assert.Equal("Running System", Row(After(Lines, 12), "srv"))
-        Assert.Equal("Running Automatic", Row(After(Lines, 13), "lanmanserver"))
-        Assert.Equal("Stopped System", Row(After(Lines, 16), "srv"))
-        Assert.Equal("Stopped Automatic", Row(After(Lines, 17), "lanmanserver"))
+        Assert.Contains("answer" & vbTab & "StopOtherServiceDialog" & vbTab & "=Cancel", After(Lines, 14))
+        Assert.Equal("Running System", Row(After(Lines, 15), "srv"))
+        Assert.Equal("Running Automatic", Row(After(Lines, 16), "lanmanserver"))
+        Assert.Equal("Stopped System", Row(After(Lines, 19), "srv"))
+        Assert.Equal("Stopped Automatic", Row(After(Lines, 20), "lanmanserver"))
     End Sub
 
     <Fact>
@@ -76,7 +77,7 @@ Public Class ServicesJobsTests
         ' Restore points are on by default. System services are deletable only when the option allows.
         Dim Lines As String() = MainDriver.Run(
             "select seclogon", "state seclogon", "click ToolStripMenuItem18", "select mysql", "select seclogon", "state seclogon",
-            "select mysql", "answer SystemRestoreDescriptionDialog TextBox1=Before removing MySQL;result:OK", "context Delete", "wait 1500", "state mysql", "restorepoints")
+            "select mysql", "answer =Yes|TextBox1=Before removing MySQL|=OK|WaitProgress!|=Yes|WaitProgress!|=OK", "context Delete", "wait 1500", "state mysql", "restorepoints")
         NoFault(Lines)
         Assert.EndsWith("ToolStripButton3=False", After(Lines, 2).Single(Function(L) L.StartsWith("state")))
         Assert.EndsWith("ToolStripButton3=True", After(Lines, 6).Single(Function(L) L.StartsWith("state")))
@@ -96,20 +97,19 @@ Public Class ServicesJobsTests
     Public Sub EditWritesNameCommandAndDescriptionStoppingTheServiceOnlyWhenItsPathChanges()
         Dim Lines As String() = MainDriver.Run(
             "select apache2.2",
-            "answer EditServiceDialog TextBox2=" & Path.Combine(Here, "ServiceUtility.exe") & ";click:Button1",
-            "answer EditServiceDialog TextBox2=" & SomeProgram & ";TextBox1=Intranet Web;TextBox3=Serves the intranet pages.;click:Button1",
-            "click ToolStripButton6", "state apache2.2", "press Button1",
-            "answer EditServiceDialog TextBox3=Serves the intranet.;click:Button1",
+            "answer TextBox2=" & Path.Combine(Here, "ServiceUtility.exe") & "|Button1|*Button3|TextBox2=" & SomeProgram & "|TextBox1=Intranet Web|TextBox3=Serves the intranet pages.|Button1|=Yes|=Yes|Progress!",
+            "click ToolStripButton6", "state apache2.2", "answer Progress!", "press Button1",
+            "answer TextBox3=Serves the intranet.|Button1",
             "click ToolStripButton6", "state apache2.2")
         NoFault(Lines)
-        Assert.Contains("refused" & vbTab & "Button3" & vbTab & "ServiceUtility itself cannot be used as a service.", After(Lines, 4))
+        Assert.Contains("refused" & vbTab & "Button3" & vbTab & "ServiceUtility itself cannot be used as a service.", After(Lines, 3))
         ' The running service is stopped (after the questions, answered Yes) before its path changes.
         Assert.Equal(
             {"The display name has changed. ServiceUtility compares image points by display name, so older image points will not match this service. Continue?",
              "The service must be stopped before its file path can be changed. Stop it now?"},
-            Messages(After(Lines, 4)))
-        Assert.Equal("Stopped Automatic", Row(After(Lines, 5), "apache2.2"))
-        Assert.Equal({"Intranet Web", SomeProgram, "Serves the intranet pages."}, {"DisplayName", "ImagePath", "Description"}.Select(Function(N) Value(After(Lines, 5), "apache2.2", N)).ToArray())
+            Messages(After(Lines, 3)))
+        Assert.Equal("Stopped Automatic", Row(After(Lines, 4), "apache2.2"))
+        Assert.Equal({"Intranet Web", SomeProgram, "Serves the intranet pages."}, {"DisplayName", "ImagePath", "Description"}.Select(Function(N) Value(After(Lines, 4), "apache2.2", N)).ToArray())
         ' Only the description changes: no question, the started service keeps running.
         Assert.Empty(Messages(After(Lines, 8)))
         Assert.Equal("Running Automatic", Row(After(Lines, 9), "apache2.2"))
@@ -119,23 +119,19 @@ Public Class ServicesJobsTests
     <Fact>
     Public Sub CreateRefusesBadNamesAndInstallsTheServiceWithItsDependenciesByServiceName()
         Dim Lines As String() = MainDriver.Run(
-            "answer AddNewServiceDialog click:Button13",
-            "answer AddNewServiceDialog TextBox10=web/front;click:Button13",
-            "answer AddNewServiceDialog TextBox10=webfront;TextBox11=Web Front;TextBox12=Serves the pages.;TextBox14=" & SomeProgram & ";ComboBox5=Manual;ComboBox1=MySQL;click:Button10;ComboBox1=Workstation;click:Button10;click:Button13",
-            "answer SystemRestoreDescriptionDialog result:OK",
-            "answer MessageBoxForm result:OK",
-            "answer AddNewServiceDialog result:Cancel",
+            "answer Button13|*TextBox10|TextBox10=web/front|Button13|*TextBox10|TextBox10=webfront|TextBox11=Web Front|TextBox12=Serves the pages.|TextBox14=" & SomeProgram &
+            "|ComboBox5=Manual|ComboBox1=MySQL|Button10|ComboBox1=Workstation|Button10|Button13|=OK|WaitProgress!|=OK|=Cancel",
             "click ToolStripMenuItem59", "state webfront", "restorepoints")
         NoFault(Lines)
-        Dim Refused As String() = After(Lines, 7).Where(Function(L) L.StartsWith("refused")).Distinct().ToArray()
+        Dim Refused As String() = After(Lines, 2).Where(Function(L) L.StartsWith("refused")).ToArray()
         Assert.Equal(
             {"refused" & vbTab & "TextBox10" & vbTab & "This field must not be empty.",
              "refused" & vbTab & "TextBox10" & vbTab & "Only Latin letters, digits, spaces, dots, hyphens, colons and underscores are allowed."}, Refused)
-        Assert.Contains("The service Web Front has been created.", Messages(After(Lines, 7)))
-        Assert.Equal("Stopped Manual", Row(After(Lines, 8), "webfront"))
-        Assert.Equal("mysql,lanmanworkstation", Value(After(Lines, 8), "webfront", "DependOnService"))
-        Assert.Equal({"Web Front", """" & SomeProgram & """", "Serves the pages.", "3"}, {"DisplayName", "ImagePath", "Description", "Start"}.Select(Function(N) Value(After(Lines, 8), "webfront", N)).ToArray())
-        Assert.Equal(2, After(Lines, 9).Count(Function(L) L.EndsWith(" Before installing the service Web Front")))
+        Assert.Contains("The service Web Front has been created.", Messages(After(Lines, 2)))
+        Assert.Equal("Stopped Manual", Row(After(Lines, 3), "webfront"))
+        Assert.Equal("mysql,lanmanworkstation", Value(After(Lines, 3), "webfront", "DependOnService"))
+        Assert.Equal({"Web Front", """" & SomeProgram & """", "Serves the pages.", "3"}, {"DisplayName", "ImagePath", "Description", "Start"}.Select(Function(N) Value(After(Lines, 3), "webfront", N)).ToArray())
+        Assert.Equal(2, After(Lines, 4).Count(Function(L) L.EndsWith(" Before installing the service Web Front")))
     End Sub
 
     <Fact>
@@ -144,9 +140,9 @@ Public Class ServicesJobsTests
         Directory.CreateDirectory(Dir)
         Try
             Dim Lines As String() = MainDriver.Run(
-                "answer DialogForm file:" & Path.Combine(Dir, "services.txt"), "click ToolStripMenuItem13",
-                "answer DialogForm file:" & Path.Combine(Dir, "drivers.txt"), "click ToolStripMenuItem14",
-                "answer DialogForm file:" & Path.Combine(Dir, "all.txt"), "click ToolStripMenuItem17")
+                "answer ComboBox@2=" & Path.Combine(Dir, "services.txt") & "|Save", "click ToolStripMenuItem13",
+                "answer ComboBox@2=" & Path.Combine(Dir, "drivers.txt") & "|Save", "click ToolStripMenuItem14",
+                "answer ComboBox@2=" & Path.Combine(Dir, "all.txt") & "|Save", "click ToolStripMenuItem17")
             NoFault(Lines)
             Dim Names As Func(Of String, String()) = Function(F) File.ReadAllLines(Path.Combine(Dir, F)).Where(Function(L) L.StartsWith("Service name: ") OrElse L.StartsWith("Driver name: ")).ToArray()
             Dim Services As String() = Names("services.txt")
