@@ -300,6 +300,89 @@ Friend Module MainDriver
                 Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
                     Output.WriteLine(String.Join(vbTab, "run", If(Key Is Nothing, "", Convert.ToString(Key.GetValue("ServiceUtility", "")))))
                 End Using
+            Case "current"
+                ' The selected tab of a tab control, or the Tag of a combo box's selected item.
+                Dim C As Control = Ctl(Of Control)(Words(1))
+                If TypeOf C Is TabControl Then
+                    Output.WriteLine(String.Join(vbTab, "selected", CType(C, TabControl).SelectedTab.Name))
+                Else
+                    Output.WriteLine(String.Join(vbTab, "selected", Path.GetFileName(Convert.ToString(CallByName(CType(C, ComboBox).SelectedItem, "Tag", CallType.Get)))))
+                End If
+            Case "tick"
+                ' Turns the check box of the list view rows that hold the text over.
+                Dim Args As String() = Words(1).Split(New Char() {" "c}, 2)
+                For Each Row As ListViewItem In Ctl(Of ListView)(Args(0)).Items
+                    If Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(I) I.Text = Args(1)) Then Row.Checked = Not Row.Checked
+                Next
+            Case "item"
+                ' Whether a menu or toolbar item is enabled and checked.
+                Dim Found As ToolStripItem = Item(Words(1), Ctl(Of MenuStrip)("MenuStrip1").Items)
+                If Found Is Nothing Then Found = Item(Words(1), Ctl(Of ToolStrip)("ToolStrip1").Items)
+                Dim Checked As Boolean = If(TypeOf Found Is ToolStripButton, CType(Found, ToolStripButton).Checked, TypeOf Found Is ToolStripMenuItem AndAlso CType(Found, ToolStripMenuItem).Checked)
+                Output.WriteLine(String.Join(vbTab, "item", Words(1), If(Found.Enabled, "enabled", "disabled"), If(Checked, "checked", "unchecked")))
+            Case "popupclick"
+                ' Clicks a button of the monitoring popup (the one an event opened).
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If TypeOf F Is ServiceUtility.Monitoring_SplashWindow AndAlso F.Visible AndAlso Not CBool(F.GetType().GetField("IsLastEventMode", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)) Then
+                        Dim B As Control = F.Controls.Find(Words(1), True)(0)
+                        B.GetType().GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(B, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                        Exit For
+                    End If
+                Next
+            Case "checkrows"
+                ' Each row of a list view: checked, kept from deletion or marked, then its texts.
+                For Each Row As ListViewItem In Ctl(Of ListView)(Words(1)).Items
+                    Dim Marks As String = If(Row.Checked, "x", "-") & If(Row.SubItems.Count > 1 AndAlso Row.SubItems(1).BackColor = CType(Field("Color_EmptyService"), Color), "m", "")
+                    Output.WriteLine(String.Join(vbTab, {"checkrows", Words(1), Marks}.Concat(Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(I) I.Text))))
+                Next
+            Case "pickrow"
+                ' Selects the rows of a list view whose texts hold the given one (or the row at an index).
+                Dim Args As String() = Words(1).Split(New Char() {" "c}, 2)
+                For Each Row As ListViewItem In Ctl(Of ListView)(Args(0)).Items
+                    Row.Selected = If(IsNumeric(Args(1)), Row.Index = CInt(Args(1)), Row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Any(Function(I) I.Text = Args(1)))
+                Next
+            Case "raise"
+                ' Raises an event of a control or component of the window, as a user's action does.
+                Dim Args As String() = Words(1).Split(" "c)
+                Dim Target As Object = GetType(ServiceUtility.Main).GetProperty(Args(0), BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window)
+                Dim E As EventArgs = If(Args(1).StartsWith("Mouse"), New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0), EventArgs.Empty)
+                Target.GetType().GetMethod("On" & Args(1), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {E.GetType()}, Nothing).Invoke(Target, {E})
+            Case "registry"
+                ' registry <service> <value> <number>: sets (making the key if need be) a number
+                ' under the service's key, as another program does; registry <service> delete.
+                Dim Args As String() = Words(1).Split(" "c)
+                Using Services As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services", True)
+                    If Args(1) = "delete" Then
+                        Services.DeleteSubKeyTree(Args(0))
+                    Else
+                        Using Key As Microsoft.Win32.RegistryKey = Services.CreateSubKey(Args(0))
+                            Key.SetValue(Args(1), CInt(Args(2)))
+                        End Using
+                    End If
+                End Using
+            Case "setfield"
+                ' setfield <name> <number>: sets a number the window keeps (e.g. a timer's count, to
+                ' shorten a wait).
+                Dim Args As String() = Words(1).Split(" "c)
+                GetType(ServiceUtility.Main).GetField(Args(0), BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Window, CInt(Args(1)))
+            Case "popups"
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If TypeOf F Is ServiceUtility.Monitoring_SplashWindow AndAlso F.Visible Then
+                        Output.WriteLine(String.Join(vbTab, "popup", F.GetType().GetField("EventText", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), F.GetType().GetField("_Name", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), CType(Field("Monitoring_Queue"), ICollection).Count, If(CBool(F.GetType().GetField("IsLastEventMode", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)), "last", "new")))
+                    End If
+                Next
+            Case "file"
+                ' The lines of a file beside the program, or the names in a folder there.
+                Dim Name As String = Path.Combine(Application.StartupPath, Words(1))
+                If Directory.Exists(Name) Then
+                    For Each F As String In Directory.GetFiles(Name).OrderBy(Function(N) N)
+                        Output.WriteLine(String.Join(vbTab, "file", Path.GetFileName(F)))
+                    Next
+                ElseIf File.Exists(Name) Then
+                    For Each Line As String In File.ReadAllLines(Name)
+                        Output.WriteLine(String.Join(vbTab, "file", Line.Trim()))
+                    Next
+                End If
         End Select
     End Sub
 
