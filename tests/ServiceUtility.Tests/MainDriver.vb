@@ -174,6 +174,31 @@ Friend Module MainDriver
                 For Each Row As ListViewItem In Ctl(Of ListView)(Names(0)).Items
                     Row.Selected = Names.Skip(1).Contains(Row.SubItems(3).Text)
                 Next
+            Case "context"
+                ' "context <item text>": right-clicks the list and clicks the menu item with this
+                ' text. Mono opens the list's menu on the button's press, before its release.
+                Dim Press As New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)
+                GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(List, New Object() {Press})
+                Dim Menu As ContextMenuStrip = List.ContextMenuStrip
+                GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(List, New Object() {Press})
+                If Menu Is Nothing Then Output.WriteLine("context" & vbTab & "none") : Exit Select
+                Output.WriteLine("context" & vbTab & String.Join("|", Menu.Items.Cast(Of ToolStripItem).Where(Function(I) Not TypeOf I Is ToolStripSeparator).Select(Function(I) I.Text & If(I.Enabled, "", "(off)"))))
+                Menu.Items.Cast(Of ToolStripItem).First(Function(I) I.Text.Trim() = Words(1).Trim()).PerformClick()
+            Case "state"
+                ' "state <service name>": the row's status and start type, the buttons, and the key.
+                Dim Row As ListViewItem = List.Items.Cast(Of ListViewItem).FirstOrDefault(Function(R) R.SubItems(3).Text = Words(1))
+                Dim Buttons As String = String.Join(" ", {"Button1", "Button2", "Button3", "Button4"}.Select(Function(B) B & "=" & Ctl(Of Button)(B).Enabled.ToString()))
+                Output.WriteLine(String.Join(vbTab, "state", Words(1), If(Row Is Nothing, "none", Row.SubItems(1).Text & vbTab & Row.SubItems(2).Text), Buttons, "ToolStripButton3=" & Item("ToolStripButton3", Ctl(Of ToolStrip)("ToolStrip1").Items).Enabled.ToString()))
+                Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\" & Words(1))
+                    If Key Is Nothing Then
+                        Output.WriteLine("key" & vbTab & Words(1) & vbTab & "none")
+                    Else
+                        For Each Name As String In Key.GetValueNames()
+                            Dim Value As Object = Key.GetValue(Name)
+                            Output.WriteLine(String.Join(vbTab, "key", Words(1), Name, If(TypeOf Value Is String(), String.Join(",", CType(Value, String())), Convert.ToString(Value))))
+                        Next
+                    End If
+                End Using
             Case "wait"
                 ' Lets the window work (timers, e.g. a recovery) for the given milliseconds.
                 Dim Until As Date = Now.AddMilliseconds(CInt(Words(1)))
@@ -231,6 +256,13 @@ Friend Module MainDriver
                 Box.Text = Parts(1)
                 Ctl(Of Control)("ComboBox4").Focus()
                 Application.DoEvents()
+            Case "restorepoints"
+                Dim Points As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "RestorePoints.txt")
+                If File.Exists(Points) Then
+                    For Each Line As String In File.ReadAllLines(Points)
+                        Output.WriteLine("restorepoint" & vbTab & Line)
+                    Next
+                End If
             Case "type"
                 ' type <control> <text>: sets a text box as a user types into it.
                 Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
@@ -401,9 +433,9 @@ Friend Module MainDriver
         Return Lines.ToArray()
     End Function
 
-    ''' <summary> The Config.xml that the last run saved, and how its process ended. </summary>
-    Friend LastConfig As String
-    Friend LastExitCode As Integer
+    ''' <summary> The Config.xml that the last run saved, and how its process ended (per test thread: test classes run in parallel). </summary>
+    <ThreadStatic> Friend LastConfig As String
+    <ThreadStatic> Friend LastExitCode As Integer
 
     Private LicenseKey As String
 
@@ -450,7 +482,7 @@ Friend Module MainDriver
 
     ''' <summary> Answers waiting for the next dialogs, and a command line for the program's next run. </summary>
     Private ReadOnly Answers As New Queue(Of String)
-    Private ProgramArguments As String
+    <ThreadStatic> Private ProgramArguments As String
 
     ''' <summary> Runs the program with a command line of its own (e.g. "-ip path"); otherwise as Run. </summary>
     Friend Function RunWithArguments(ByVal Arguments As String, ByVal ParamArray StepList As String()) As String()
@@ -466,18 +498,22 @@ Friend Module MainDriver
     ''' One answer to a dialog ("Type!" waits until a dialog of that type has closed by itself, and
     ''' then goes to the next one as no answer; "." lets a tick pass): "Name=text" focuses the control and sets its text, "List+text" checks
     ''' and "List#text" selects the list rows with a cell that contains text, "?Name" writes whether
-    ''' the control is enabled, "=Result" closes with that result, and a bare name clicks that
+    ''' the control is enabled, "*Name" writes the error shown beside it, "=Result" closes with that result, and a bare name clicks that
     ''' button. A control is found by name, by its text without "&amp;", or by its type's name;
     ''' "Key@2" is the second such control.
     ''' </summary>
     Private Sub Answer(ByVal F As Form, ByVal A As String)
-        Output.WriteLine("answer" & vbTab & F.GetType().Name & vbTab & A)
+        Output.WriteLine("answer" & vbTab & F.GetType().Name & vbTab & A & MessageText(F))
         Dim Index As Integer = A.IndexOfAny(New Char() {"="c, "+"c, "#"c})
         If A.EndsWith("!") OrElse A = "." Then
         ElseIf A.StartsWith("=") Then
             F.DialogResult = CType([Enum].Parse(GetType(DialogResult), A.Substring(1)), DialogResult)
         ElseIf A.StartsWith("?") Then
             Output.WriteLine(String.Join(vbTab, "enabled", A.Substring(1), Find(F, A.Substring(1)).Enabled))
+        ElseIf A.StartsWith("*") Then
+            ' "*Name": the error the dialog's ErrorProvider1 shows beside that control.
+            Dim Errors As ErrorProvider = CType(F.GetType().GetProperty("ErrorProvider1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), ErrorProvider)
+            Output.WriteLine(String.Join(vbTab, "refused", A.Substring(1), Errors.GetError(Find(F, A.Substring(1)))))
         ElseIf Index > 0 AndAlso A(Index) = "="c Then
             Dim C As Control = Find(F, A.Substring(0, Index))
             C.Focus()
