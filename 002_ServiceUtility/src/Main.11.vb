@@ -108,32 +108,32 @@ Partial Public Class Main
 #End Region
 
 #Region "ListView Event"
-    ' Also on MouseDown: Mono opens the context menu there, Windows after MouseUp.
+    ' Each list also on MouseDown: Mono opens the context menu there, Windows after MouseUp.
     Private Sub ListView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseUp, ListView1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView1)
         End If
     End Sub
 
-    Private Sub ListView2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView2.MouseUp
+    Private Sub ListView2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView2.MouseUp, ListView2.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView2)
         End If
     End Sub
 
-    Private Sub ListView3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView3.MouseUp
+    Private Sub ListView3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView3.MouseUp, ListView3.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView3)
         End If
     End Sub
 
-    Private Sub ListView4_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView4.MouseUp
+    Private Sub ListView4_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView4.MouseUp, ListView4.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView4)
         End If
     End Sub
 
-    Private Sub ListView5_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView5.MouseUp
+    Private Sub ListView5_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView5.MouseUp, ListView5.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView5)
         Else
@@ -142,7 +142,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub ListView6_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView6.MouseUp
+    Private Sub ListView6_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView6.MouseUp, ListView6.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Call CreateDynamicalCM(ListView6)
         End If
