@@ -50,7 +50,7 @@ Public Class ImagePointTests
             "answer TextBox2=before|Button1", "click ToolStripMenuItem26",
             "select apache2.2", "pick ComboBox1 Disabled",
             "reg apache2.2 ImagePath ""D:\Program Files\Apache Software Foundation\Apache2.2\bin\httpd.exe"" -k runservice",
-            "reg mysql", "click ToolStripButton5",
+            "registry mysql delete", "click ToolStripButton5",
             "tab 1", "pick ComboBox2 before", "rows ListView3", "texts status",
             "click ToolStripMenuItem158", "rows ListView3", "texts status",
             "mark ListView2 backupagent", "click ToolStripButton20", "selected ListView3")
@@ -73,7 +73,7 @@ Public Class ImagePointTests
     Public Sub RecoversStartTypesAndStatesAndShowsAServiceDeletedSinceAsNotFound()
         Dim Lines As String() = MainDriver.Run(
             "answer TextBox2=before|Button1", "click ToolStripMenuItem26",
-            "select apache2.2", "pick ComboBox1 Disabled", "answer Progress!", "press Button2", "reg mysql",
+            "select apache2.2", "pick ComboBox1 Disabled", "answer Progress!", "press Button2", "registry mysql delete",
             "tab 2", "pick ComboBox4 before", "mark ListView4 apache2.2 mysql", "click ToolStripButton10",
             "mark ListView4 backupagent", "click ToolStripButton16", "rows RD_ListView1",
             "answer =Yes|=Ignore", "click ToolStripButton28", "wait 3000", "rows RD_ListView1", "texts status",

@@ -105,6 +105,13 @@ Friend Module MainDriver
         Return Nothing
     End Function
 
+    ''' <summary> An item of the main menu or, failing that, of the toolbar. </summary>
+    Private Function BarItem(ByVal Name As String) As ToolStripItem
+        Dim Found As ToolStripItem = Item(Name, Ctl(Of MenuStrip)("MenuStrip1").Items)
+        If Found Is Nothing Then Found = Item(Name, Ctl(Of ToolStrip)("ToolStrip1").Items)
+        Return Found
+    End Function
+
     Private Function Kind(ByVal C As Color) As String
         If C = CType(Field("Color_SystemService"), Color) Then Return "system"
         If C = CType(Field("Color_OtherService"), Color) Then Return "other"
@@ -121,9 +128,7 @@ Friend Module MainDriver
                     Output.WriteLine(String.Join(vbTab, "row", Row.SubItems(3).Text, Row.Text, Kind(Row.BackColor), Row.SubItems(2).Text))
                 Next
             Case "click"
-                Dim Found As ToolStripItem = Item(Words(1), Ctl(Of MenuStrip)("MenuStrip1").Items)
-                If Found Is Nothing Then Found = Item(Words(1), Ctl(Of ToolStrip)("ToolStrip1").Items)
-                Found.PerformClick()
+                BarItem(Words(1)).PerformClick()
             Case "select"
                 For Each Row As ListViewItem In List.Items
                     Row.Selected = (Row.SubItems(3).Text = Words(1))
@@ -207,13 +212,10 @@ Friend Module MainDriver
                     Threading.Thread.Sleep(20)
                 Loop
             Case "reg"
-                ' "reg name value": a value of a service's key, "reg name value data" sets it (as text),
-                ' "reg name" deletes the key.
+                ' "reg name value": a value of a service's key, "reg name value data" sets it (as text).
                 Dim Parts As String() = Words(1).Split(New Char() {" "c}, 3)
                 Using Services As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services", True)
-                    If Parts.Length = 1 Then
-                        Services.DeleteSubKeyTree(Parts(0))
-                    ElseIf Parts.Length = 3 Then
+                    If Parts.Length = 3 Then
                         Using Key As Microsoft.Win32.RegistryKey = Services.OpenSubKey(Parts(0), True)
                             Key.SetValue(Parts(1), Parts(2))
                         End Using
@@ -267,8 +269,6 @@ Friend Module MainDriver
                 ' type <control> <text>: sets a text box as a user types into it.
                 Dim Parts As String() = Words(1).Split(New Char() {" "c}, 2)
                 Ctl(Of Control)(Parts(0)).Text = If(Parts.Length > 1, Parts(1), "")
-            Case "text"
-                Output.WriteLine(String.Join(vbTab, "text", Words(1), Ctl(Of Control)(Words(1)).Text))
             Case "checked"
                 ' checked <item>...: the check marks of menu items (main or tray menu).
                 For Each Name As String In Words(1).Split(" "c)
@@ -316,8 +316,7 @@ Friend Module MainDriver
                 Next
             Case "item"
                 ' Whether a menu or toolbar item is enabled and checked.
-                Dim Found As ToolStripItem = Item(Words(1), Ctl(Of MenuStrip)("MenuStrip1").Items)
-                If Found Is Nothing Then Found = Item(Words(1), Ctl(Of ToolStrip)("ToolStrip1").Items)
+                Dim Found As ToolStripItem = BarItem(Words(1))
                 Dim Checked As Boolean = If(TypeOf Found Is ToolStripButton, CType(Found, ToolStripButton).Checked, TypeOf Found Is ToolStripMenuItem AndAlso CType(Found, ToolStripMenuItem).Checked)
                 Output.WriteLine(String.Join(vbTab, "item", Words(1), If(Found.Enabled, "enabled", "disabled"), If(Checked, "checked", "unchecked")))
             Case "popupclick"

@@ -18,8 +18,8 @@ Public Class MainOptionsTrayTests
 
     <Fact>
     Public Sub ANoteTypedForAServiceComesBackAfterSelectingAnotherAndAfterARestart()
-        Dim Lines As String() = MainDriver.Run("select mysql", "type TextBox8 Back up the database first", "select upnphost", "text TextBox8",
-                                               "select mysql", "text TextBox8", "restart", "select upnphost", "select mysql", "text TextBox8")
+        Dim Lines As String() = MainDriver.Run("select mysql", "type TextBox8 Back up the database first", "select upnphost", "texts TextBox8",
+                                               "select mysql", "texts TextBox8", "restart", "select upnphost", "select mysql", "texts TextBox8")
         NoErrors(Lines)
         Assert.Equal({"TextBox8" & vbTab, "TextBox8" & vbTab & "Back up the database first", "TextBox8" & vbTab & "Back up the database first"}, Values(Lines, "text"))
     End Sub
